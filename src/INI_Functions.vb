@@ -46,7 +46,7 @@ Public Module INI_Functions
 
   Public Declare Function QueryDosDevice Lib "kernel32" _
                           Alias "QueryDosDeviceA" _
-                          (ByVal lpDeviceName As String _
+                          (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDeviceName As String _
                         , ByVal lpTargetPath As String _
                         , ByVal ucchMax As Integer) As Integer
 

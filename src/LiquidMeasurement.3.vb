@@ -379,6 +379,7 @@ Partial Public Class LiquidMeasurement
 
       If ComSerial.SelectComPort(Port, Baud, ProbingUnit) Then
         ComPort = Port
+        BaudRate = Baud
         SelectComBaudMenuItems(Port, Baud)
         SetDeviceImageSerialInfo(Port, Baud)
 

@@ -232,7 +232,7 @@ Partial Public Class LiquidMeasurement
         Else
             'Else, come out of this case after messaging user:
             msg = String.Format("The USB-to-Serial {0} device to the instrument has been disconnected." _
-            , StripComPortName(RemovedPort)) & vbCrLf
+            , Serial.StripComPortName(RemovedPort)) & vbCrLf
             msg &= "Reconnect and click 'Connect' to connect to the instrument." & vbCrLf
             MsgBox(msg, MsgBoxStyle.Exclamation, "USB-to-Serial Change")
             RemovedPort = String.Empty

@@ -19,6 +19,13 @@ Public Class Model
         Dim Mode1_EnableEngData As String                   'Dev FW newer than 3.6
         Dim Mode200HzItems As Mode200Hz
     End Structure
+    Public Enum CoreTypes
+        MODEL_S200 = 200
+        MODEL_S210 = 210
+        MODEL_S230 = 230
+        MODEL_S310 = 310
+        MODEL_S330 = 330
+    End Enum
     Public Structure AuxBoard
         Dim AuxConfig As Integer
         Dim WorkingConfig As Integer
@@ -174,7 +181,7 @@ Public Class Model
 
     Public Const MAX_BAUD As Integer = 115200                                                'Model S100
     Public Const MIN_BAUD As Integer = 4800
-    Public Shared BaudRates() As Integer                                            'DEFINE THE OPTIONS
+    Public Shared BaudRates() As Integer = {4800, 9600, 19200, 38400, 57600, 115200} 'DEFINE THE OPTIONS
     ''' <summary>
     ''' A Dictionary with the default comparer matches keys case-sensitively, and adding a key that
     ''' is already present throws an exception.
@@ -197,7 +204,7 @@ Public Class Model
     Public Shared StartupPosition As Point                      'To replace the NewLeft() and etc
     Public Shared ComPort As String
     Public Shared BaudRate As Integer
-    Public Shared LogFilePath As String
+    Public Shared LogFilePath As String = "."
     Public Shared S200_Password As String
     Public Shared EnableErrorBeepsFlag As Boolean
     Public Shared CheckResponseCRCFlag As Boolean

@@ -62,11 +62,10 @@ Public Class Serial
             .Handshake = IO.Ports.Handshake.None
             .DtrEnable = False
             .WriteTimeout = 1500
-            .DiscardNull = False
             .ReadBufferSize = 4096
             .ReadTimeout = 1500             'TheSerial.ReadLine times out after this time
-            ' DataReceived fires as soon as one byte arrives.
-            .ReceivedBytesThreshold = 1
+            ' DiscardNull (False) and ReceivedBytesThreshold (1: DataReceived fires as soon as one
+            ' byte arrives) stay at their defaults.
             .RtsEnable = False
             .WriteBufferSize = 2048
         End With
@@ -431,8 +430,8 @@ Public Class Serial
                     End If
                 End If
                 'If the following two character sequence is CHR$(0), CHR$(0), end processing of names
-                If CStr(sDevices(iPos + 1)) = Char.ConvertFromUtf32(0) AndAlso _
-                    CStr(sDevices(iPos + 2)) = Char.ConvertFromUtf32(0) Then
+                If CStr(sDevices(iPos)) = Char.ConvertFromUtf32(0) AndAlso _
+                    CStr(sDevices(iPos + 1)) = Char.ConvertFromUtf32(0) Then
                     ' Done scanning - Exit the For loop
                     Exit For
                 End If
@@ -676,7 +675,7 @@ Public Class Serial
     ''' <summary>
     ''' Public because Close starts it on a worker thread.
     ''' </summary>
-    Public Sub ClosePort()
+    Public Sub ClosePort() Implements ISerial.ClosePort
         'Do not allow the port to close if Comm.IsOpen = False.
 
         'Throws innocuous error CrossApp Thread Access. Should only fire when the app is closing.
