@@ -190,32 +190,37 @@ Public Class Harness
     End Property
 
     ''' <summary>
-    ''' One thread for every form, with a message pump that outlives Application.Exit.
+    ''' A UI thread of the harness's own, with a message pump that outlives Application.Exit.
     ''' </summary>
     Private Shared Sub StartUi()
-        If UiControl IsNot Nothing Then Return
         Dim ready As New ManualResetEvent(False)
         Dim ui As New Thread(Sub()
                                  UiControl = New Control()
-                                 UiControl.CreateControl()
                                  Dim h As IntPtr = UiControl.Handle
                                  ready.Set()
-                                 Do
-                                     Application.DoEvents()
-                                     Thread.Sleep(5)
+                                 Do While UiControl IsNot Nothing
+                                     Application.Run(New ApplicationContext())
                                  Loop
                              End Sub)
         ui.IsBackground = True
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         ready.WaitOne()
-        DataReceivedAgent.Agent.Main()
+        If Not AgentStarted Then DataReceivedAgent.Agent.Main()
+        AgentStarted = True
     End Sub
+
+    Private Shared AgentStarted As Boolean
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form IsNot Nothing Then
             OnUi(Sub() If Not Form.IsDisposed Then Form.Close())
         End If
+        Dim control As Control = UiControl
+        control.Invoke(Sub()
+                           UiControl = Nothing
+                           Application.ExitThread()
+                       End Sub)
         For Each p As Process In Processes
             If Not p.HasExited Then p.Kill()
             p.WaitForExit()
