@@ -25,6 +25,7 @@ Public Class Harness
     ''' </summary>
     Public Sub New(Optional ByVal port As Boolean = True, Optional ByVal sensorOptions As String = "")
         StartUi()
+        LogStart = LogText.Length
         WorkDir = Path.Combine(Path.GetTempPath(), "lms-test-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(WorkDir)
         Directory.SetCurrentDirectory(WorkDir)
@@ -179,6 +180,17 @@ Public Class Harness
     Public Shared ReadOnly Property IniFile As String
         Get
             Return Path.ChangeExtension(Application.ExecutablePath, ".INI")
+        End Get
+    End Property
+
+    Private ReadOnly LogStart As Integer
+
+    ''' <summary>
+    ''' What the program logged since this harness started.
+    ''' </summary>
+    Public ReadOnly Property NewLog As String
+        Get
+            Return LogText.Substring(Math.Min(LogStart, LogText.Length))
         End Get
     End Property
 
