@@ -231,8 +231,8 @@ Partial Public Class LiquidMeasurement
             tempArray = {Model.S200_CurrentSettings.LiquidMeasurementsSetting.FilterMode, ",", Model.S200_CurrentSettings.LiquidMeasurementsSetting.OutMeasurementRate, ",", Model.S200_CurrentSettings.LiquidMeasurementsSetting.NoiseVal, ",", Model.S200_CurrentSettings.LiquidMeasurementsSetting.RunningAverage}
             tempParams = String.Concat(tempArray)
             tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.FitlerMode_MeasInterval_NoiseVal_RunAverage_LS_Set, tempParams))
-            tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.Consecutive_Errors_AllowedLS_Set, Model.S200_CurrentSettings.LiquidMeasurementsSetting.ErrorReporting))
-            tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.Error_ReportingLS_Set, Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors))
+            tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.Consecutive_Errors_AllowedLS_Set, Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors))
+            tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.Error_ReportingLS_Set, Model.S200_CurrentSettings.LiquidMeasurementsSetting.ErrorReporting))
         End If
 
         If S200ChangedItems.BaudRateChanged Then

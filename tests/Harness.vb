@@ -3,6 +3,9 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Threading
 
+' The tests share one working folder, port and log: they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the program's main form on one UI thread, in a working folder of its own with the COM7
 ''' pseudo-terminal pair and the sensor stand-in on the other end, and answers the dialogs it
@@ -107,7 +110,7 @@ Public Class Harness
             If If(onUiThread, OnUi(condition), condition()) Then Return
             Thread.Sleep(100)
         Loop While Now < until
-        Throw New TimeoutException("Condition not met in " & seconds & " s; open: " & OnUi(Function() String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text & If(f.Visible, " (shown)", "") & If(f.Modal, " (modal)", "")))) & "; " & If(UiError Is Nothing, "", UiError.ToString()))
+        Throw New TimeoutException("Condition not met in " & seconds & " s; open: " & OnUi(Function() String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text & If(f.Visible, " (shown)", "") & If(f.Modal, " (modal: " & DialogText(f) & ")", "")))) & "; " & If(UiError Is Nothing, "", UiError.ToString()))
     End Sub
 
     ''' <summary>
@@ -120,6 +123,15 @@ Public Class Harness
                     Return found IsNot Nothing
                 End Function, seconds)
         Return found
+    End Function
+
+    ''' <summary>
+    ''' Waits for a dialog of the program's own type T.
+    ''' </summary>
+    Public Shared Function WaitDialog(Of T As Form)(Optional ByVal seconds As Integer = 20) As T
+        Dim dialog As Form = WaitDialog(seconds)
+        If TypeOf dialog Is T Then Return CType(dialog, T)
+        Throw New InvalidCastException("Expected " & GetType(T).Name & ", found: " & DialogText(dialog))
     End Function
 
     ''' <summary>
@@ -145,15 +157,18 @@ Public Class Harness
     End Function
 
     Public Shared Sub Press(ByVal dialog As Form, ByVal button As String)
-        Dim target As Button = OnUi(Function() FindControls(Of Button)(dialog).First(Function(b) b.Text.Replace("&", "") = button))
+        Dim target As Button = OnUi(Function() FindControls(Of Button)(dialog).FirstOrDefault(Function(b) b.Text.Replace("&", "") = button))
+        If target Is Nothing Then Throw New ArgumentException("No button " & button & " in " & DialogText(dialog))
         Begin(Sub() target.PerformClick())
-        WaitFor(Function() Not dialog.Visible)
+        WaitFor(Function() Not dialog.Visible AndAlso Not dialog.Modal)
     End Sub
 
     ''' <summary>
     ''' Types the text into the dialog's text box (input box) or file name box (file dialog).
     ''' </summary>
     Public Shared Sub TypeInto(ByVal dialog As Form, ByVal text As String)
+        ' A file dialog reads its folder after it shows; a click before that is lost.
+        Thread.Sleep(1000)
         OnUi(Sub()
                  Dim box As Control = FindControls(Of TextBox)(dialog).Cast(Of Control)().FirstOrDefault()
                  If box Is Nothing Then box = FindControls(Of ComboBox)(dialog).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -197,7 +212,11 @@ Public Class Harness
     Public Shared ReadOnly Property LogText As String
         Get
             Dim logFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME)
-            Return If(File.Exists(logFile), File.ReadAllText(logFile), String.Empty)
+            If Not File.Exists(logFile) Then Return String.Empty
+            ' Shared for writing, so the program can go on logging while a test reads.
+            Using reader As New StreamReader(New FileStream(logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                Return reader.ReadToEnd()
+            End Using
         End Get
     End Property
 
@@ -225,14 +244,16 @@ Public Class Harness
     Private Shared AgentStarted As Boolean
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Form IsNot Nothing Then
-            OnUi(Sub() If Not Form.IsDisposed Then Form.Close())
-        End If
+        ' Dialogs a failed test left open go first; the thread is left behind if it does not stop.
         Dim control As Control = UiControl
-        control.Invoke(Sub()
-                           UiControl = Nothing
-                           Application.ExitThread()
-                       End Sub)
+        Dim done As IAsyncResult = control.BeginInvoke(Sub()
+                                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
+                                                               f.Close()
+                                                           Next
+                                                           UiControl = Nothing
+                                                           Application.ExitThread()
+                                                       End Sub)
+        done.AsyncWaitHandle.WaitOne(10000)
         For Each p As Process In Processes
             If Not p.HasExited Then p.Kill()
             p.WaitForExit()
