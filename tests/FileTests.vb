@@ -26,12 +26,15 @@ Public Class FileTests
         Harness.WaitFor(Function() GoCount(h) > starts, 30)
     End Sub
 
-    Private Shared Sub Upload(ByVal h As Harness, ByVal file As String)
+    Private Shared Function Upload(ByVal h As Harness, ByVal file As String, Optional ByVal lockFile As Boolean = False) As FileStream
         h.Click(h.Form.UploadSavedSettingsToolStripMenuItem)
         Dim fileDialog As Form = Harness.WaitDialog()
         Harness.TypeInto(fileDialog, file)
+        ' A file locked by another user cannot be read when the dialog closes.
+        Dim locked As FileStream = If(lockFile, New FileStream(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None), Nothing)
         Harness.Press(fileDialog, "Open")
-    End Sub
+        Return locked
+    End Function
 
     <Fact>
     Public Sub SaveSettingsWritesHeaderAndEverySetting()
@@ -109,8 +112,7 @@ Public Class FileTests
             Harness.WaitFor(Function() GoCount(h) > starts, 60)
             Assert.Contains("SendCmdStr(""$DM,6"")", h.NewLog)
 
-            Using locked As New FileStream(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
-                Upload(h, file)
+            Using locked As FileStream = Upload(h, file, lockFile:=True)
                 Harness.Answer("Cannot read file: """ & file & """!", "OK")
             End Using
         End Using

@@ -28,6 +28,7 @@ Public Class Harness
     ''' </summary>
     Public Sub New(Optional ByVal port As Boolean = True, Optional ByVal sensorOptions As String = "")
         StartUi()
+        LiquidMeasurement.TestModel = 0     ' as at the program's start: no sensor detected yet
         LogStart = LogText.Length
         WorkDir = Path.Combine(Path.GetTempPath(), "lms-test-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(WorkDir)
@@ -96,12 +97,21 @@ Public Class Harness
 
     Public Shared UiError As Exception
 
+    ''' <summary>
+    ''' Runs the function on the UI thread and waits for it, a minute at the most.
+    ''' </summary>
     Public Shared Function OnUi(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(UiControl.Invoke(f), T)
+        If Not UiControl.InvokeRequired Then Return f()
+        Dim call_ As IAsyncResult = UiControl.BeginInvoke(f)
+        If Not call_.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("The UI thread did not answer")
+        Return CType(UiControl.EndInvoke(call_), T)
     End Function
 
     Public Shared Sub OnUi(ByVal action As Action)
-        UiControl.Invoke(action)
+        OnUi(Function()
+                 action()
+                 Return True
+             End Function)
     End Sub
 
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20, Optional ByVal onUiThread As Boolean = True)

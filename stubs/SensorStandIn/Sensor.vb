@@ -8,7 +8,7 @@ Imports System.Threading
 
 Module Sensor
 
-    Private Port As FileStream
+    Private Port As FileStream, Reader As FileStream
     Private ReadOnly PortLock As New Object
     Private ReadOnly State As New Dictionary(Of String, String)
     Private ReadOnly OkOnly As String() = {"LO", "LI", "PG", "RS", "AC", "SU", "GO", "ST", "BN", "MS", "FS"}
@@ -35,14 +35,16 @@ Module Sensor
             State(item.Split("="c)(0)) = item.Substring(item.IndexOf("="c) + 1)
         Next
 
-        Port = New FileStream(args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+        ' One stream each way: a FileStream that writes drops the bytes it has read ahead.
+        Reader = New FileStream(args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+        Port = New FileStream(args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
         Dim stream As New Thread(AddressOf SendMeasurements)
         stream.IsBackground = True
         stream.Start()
 
         Dim line As New System.Text.StringBuilder
         Do
-            Dim b As Integer = Port.ReadByte()
+            Dim b As Integer = Reader.ReadByte()
             If b < 0 Then Exit Do
             If b = 13 OrElse b = 10 Then
                 If line.Length > 0 Then Handle(line.ToString().Trim())
@@ -99,8 +101,10 @@ Module Sensor
                 Return (n And 1).ToString() & "," & ((n >> 1) And 1).ToString()
             Case code = "FM" AndAlso values.Length = 5
                 Return String.Join(",", values(0), values(1), values(3), values(4))
+            Case code = "TV" AndAlso values.Length < 3
+                Return param & "," & State("TV").Split(","c)(2)
             Case Array.IndexOf(TrailingZero, code) >= 0
-                Return param & ",0"
+                Return String.Join(",", values.Take(If(code = "RD", 2, 1))) & ",0"
             Case Else
                 Return param
         End Select
