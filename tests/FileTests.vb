@@ -93,7 +93,7 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub UploadStopsOrGoesOnAtABadLineAndReportsAnUnreadableFile()
+    Public Sub UploadStopsOrGoesOnAtABadLine()
         Using h As New Harness()
             h.OpenMainForm()
             h.Connect()
@@ -111,10 +111,21 @@ Public Class FileTests
             Harness.Answer("Line 3: Invalid settings command!", "Yes")
             Harness.WaitFor(Function() GoCount(h) > starts, 60)
             Assert.Contains("SendCmdStr(""$DM,6"")", h.NewLog)
+        End Using
+    End Sub
 
+    <Fact>
+    Public Sub UploadReportsAFileThatCannotBeRead()
+        Using h As New Harness()
+            h.OpenMainForm()
+            h.Connect()
+            Dim file As String = Path.Combine(h.WorkDir, "locked.txt")
+            IO.File.WriteAllText(file, "$MM,4" & vbCrLf)
+            Dim starts As Integer = GoCount(h)
             Using locked As FileStream = Upload(h, file, lockFile:=True)
                 Harness.Answer("Cannot read file: """ & file & """!", "OK")
             End Using
+            Harness.WaitFor(Function() GoCount(h) > starts)
         End Using
     End Sub
 
