@@ -74,11 +74,10 @@ Public Class FileTests
             SaveSettings(h, "before", file)
             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("$CE,10", "$CE,100"))
 
-            Dim starts As Integer = GoCount(h)
+            Dim starts As Integer = GoCount(h), before As Integer = h.NewLog.Length
             Upload(h, file)
             Harness.WaitFor(Function() GoCount(h) > starts, 60)
-            Dim log As String = h.NewLog
-            log = log.Substring(log.LastIndexOf("SendCmdStr(""$BA,115200"")"))
+            Dim log As String = h.NewLog.Substring(before)
             For Each sent As String In {"$MU,F,2", "$CE,100", "$OS,1,1,0,1", "$AC", "$SU", "$LJ", "$GO,0"}
                 Assert.Contains("SendCmdStr(""" & sent & """)", log)
             Next
@@ -92,26 +91,36 @@ Public Class FileTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub UploadStopsOrGoesOnAtABadLine()
+    ''' <summary>
+    ''' Uploads a file whose third line lacks its "$", answering the question with the button.
+    ''' </summary>
+    Private Shared Function UploadBadLine(ByVal answer As String) As String
         Using h As New Harness()
             h.OpenMainForm()
             h.Connect()
             Dim file As String = Path.Combine(h.WorkDir, "bad.txt")
             IO.File.WriteAllText(file, "; comment" & vbCrLf & "$MM,4" & vbCrLf & "MM,4" & vbCrLf & "$DM,6" & vbCrLf)
-
             Dim starts As Integer = GoCount(h)
             Upload(h, file)
-            Harness.Answer("Line 3: Invalid settings command!", "No")
-            Harness.WaitFor(Function() GoCount(h) > starts, 20)
-            Assert.DoesNotContain("SendCmdStr(""$DM,6"")", h.NewLog)
-
-            starts = GoCount(h)
-            Upload(h, file)
-            Harness.Answer("Line 3: Invalid settings command!", "Yes")
+            Harness.Answer("Line 3: Invalid settings command!", answer)
             Harness.WaitFor(Function() GoCount(h) > starts, 60)
-            Assert.Contains("SendCmdStr(""$DM,6"")", h.NewLog)
+            Return h.NewLog
         End Using
+    End Function
+
+    <Fact>
+    Public Sub UploadStopsAtABadLineOnNo()
+        Dim log As String = UploadBadLine("No")
+        Assert.Contains("SendCmdStr(""$MM,4"")", log)
+        Assert.DoesNotContain("SendCmdStr(""$DM,6"")", log)
+        Assert.DoesNotContain("SendCmdStr(""$SU"")", log)
+    End Sub
+
+    <Fact>
+    Public Sub UploadGoesOnPastABadLineOnYes()
+        Dim log As String = UploadBadLine("Yes")
+        Assert.Contains("SendCmdStr(""$DM,6"")", log)
+        Assert.Contains("SendCmdStr(""$SU"")", log)
     End Sub
 
     <Fact>

@@ -35,9 +35,11 @@ Public Class SettingsTests
                              dialog.rdoErrorsOff.Checked = True
                          End Sub)
             Assert.Equal(6.096D, Harness.OnUi(Function() dialog.nudMeasSpan.Value), 3)
+            Dim starts As Integer = GoCount(h)
             Harness.Press(dialog, "Save Changes")
-            Harness.WaitFor(Function() h.Form.lbl4mADistance.Text = "6.55 M" AndAlso h.Form.lbl20mADistance.Text = "0.46 M", 60)
-            Harness.WaitFor(Function() h.Form.lblDiffSurface.Text.EndsWith(" M") AndAlso h.Form.btnSetupSettings.Enabled, 20)
+            Harness.WaitFor(Function() GoCount(h) > starts, 60)
+            Assert.Equal({"6.55 M", "0.46 M"}, Harness.OnUi(Function() {h.Form.lbl4mADistance.Text, h.Form.lbl20mADistance.Text}))
+            Harness.WaitFor(Function() h.Form.lblDiffSurface.Text.EndsWith(" M"), 20)
             For Each sent As String In {"$MU,M,2", "$FT,6.5532,0.4572,0,240,1,1,2,3,4", "$OS,1,1,0,1", "$CE,255", "$NE,1", "$AC", "$SU", "$GO,0"}
                 Assert.Contains("SendCmdStr(""" & sent & """)", h.NewLog)
             Next
@@ -45,7 +47,7 @@ Public Class SettingsTests
             ' The sensor read back the new values.
             dialog = OpenSetup(h)
             Assert.Equal({"4 mA", "If Distance < 4 mA, set to 3.5 mA", "Meters", "Off", "Open Tank", "Smooth", "Very Turbulent"}, Checked(dialog))
-            Dim starts As Integer = GoCount(h)
+            starts = GoCount(h)
             Harness.Press(dialog, "Cancel")
             Harness.WaitFor(Function() GoCount(h) = starts + 1)
         End Using
