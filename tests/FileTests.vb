@@ -1,20 +1,15 @@
 Imports System.IO
-Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Issue 5: saving the sensor's settings to a file and uploading a saved file.
 ''' </summary>
 Public Class FileTests
 
-    Private Shared Function GoCount(ByVal h As Harness) As Integer
-        Return Regex.Matches(h.NewLog, "SendCmdStr\(""\$GO,0""\)").Count
-    End Function
-
     ''' <summary>
     ''' File > Save Settings with this comment into this file, as a user does it.
     ''' </summary>
     Private Shared Sub SaveSettings(ByVal h As Harness, ByVal comment As String, ByVal file As String)
-        Dim starts As Integer = GoCount(h)
+        Dim starts As Integer = h.GoCount()
         h.Click(h.Form.SaveSettingsToolStripMenuItem)
         Dim input As Form = Harness.WaitDialog()
         Assert.Contains("Enter information about the sensor settings to be saved.", Harness.DialogText(input))
@@ -23,7 +18,7 @@ Public Class FileTests
         Dim fileDialog As Form = Harness.WaitDialog()
         Harness.TypeInto(fileDialog, file)
         Harness.Press(fileDialog, "Save")
-        Harness.WaitFor(Function() GoCount(h) > starts, 30)
+        Harness.WaitFor(Function() h.GoCount() > starts, 30)
     End Sub
 
     Private Shared Function Upload(ByVal h As Harness, ByVal file As String, Optional ByVal lockFile As Boolean = False) As FileStream
@@ -74,9 +69,9 @@ Public Class FileTests
             SaveSettings(h, "before", file)
             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("$CE,10", "$CE,100"))
 
-            Dim starts As Integer = GoCount(h), before As Integer = h.NewLog.Length
+            Dim starts As Integer = h.GoCount(), before As Integer = h.NewLog.Length
             Upload(h, file)
-            Harness.WaitFor(Function() GoCount(h) > starts, 60)
+            Harness.WaitFor(Function() h.GoCount() > starts, 60)
             Dim log As String = h.NewLog.Substring(before)
             For Each sent As String In {"$MU,F,2", "$CE,100", "$OS,1,1,0,1", "$AC", "$SU", "$LJ", "$GO,0"}
                 Assert.Contains("SendCmdStr(""" & sent & """)", log)
@@ -100,10 +95,10 @@ Public Class FileTests
             h.Connect()
             Dim file As String = Path.Combine(h.WorkDir, "bad.txt")
             IO.File.WriteAllText(file, "; comment" & vbCrLf & "$MM,4" & vbCrLf & "MM,4" & vbCrLf & "$DM,6" & vbCrLf)
-            Dim starts As Integer = GoCount(h)
+            Dim starts As Integer = h.GoCount()
             Upload(h, file)
             Harness.Answer("Line 3: Invalid settings command!", answer)
-            Harness.WaitFor(Function() GoCount(h) > starts, 60)
+            Harness.WaitFor(Function() h.GoCount() > starts, 60)
             Return h.NewLog
         End Using
     End Function
@@ -130,11 +125,11 @@ Public Class FileTests
             h.Connect()
             Dim file As String = Path.Combine(h.WorkDir, "locked.txt")
             IO.File.WriteAllText(file, "$MM,4" & vbCrLf)
-            Dim starts As Integer = GoCount(h)
+            Dim starts As Integer = h.GoCount()
             Using locked As FileStream = Upload(h, file, lockFile:=True)
                 Harness.Answer("Cannot read file: """ & file & """!", "OK")
             End Using
-            Harness.WaitFor(Function() GoCount(h) > starts)
+            Harness.WaitFor(Function() h.GoCount() > starts)
         End Using
     End Sub
 

@@ -219,6 +219,13 @@ Public Class Harness
         End Get
     End Property
 
+    ''' <summary>
+    ''' How often measuring was started since this harness started.
+    ''' </summary>
+    Public Function GoCount() As Integer
+        Return Text.RegularExpressions.Regex.Matches(NewLog, "SendCmdStr\(""\$GO,0""\)").Count
+    End Function
+
     Public Shared ReadOnly Property LogText As String
         Get
             Dim logFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME)

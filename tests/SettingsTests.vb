@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Issue 4: Setup Settings, distance offset, instrument baud rate, factory defaults, error replies.
@@ -35,9 +34,9 @@ Public Class SettingsTests
                              dialog.rdoErrorsOff.Checked = True
                          End Sub)
             Assert.Equal(6.096D, Harness.OnUi(Function() dialog.nudMeasSpan.Value), 3)
-            Dim starts As Integer = GoCount(h)
+            Dim starts As Integer = h.GoCount()
             Harness.Press(dialog, "Save Changes")
-            Harness.WaitFor(Function() GoCount(h) > starts, 60)
+            Harness.WaitFor(Function() h.GoCount() > starts, 60)
             Assert.Equal({"6.55 M", "0.46 M"}, Harness.OnUi(Function() {h.Form.lbl4mADistance.Text, h.Form.lbl20mADistance.Text}))
             Harness.WaitFor(Function() h.Form.lblDiffSurface.Text.EndsWith(" M"), 20)
             For Each sent As String In {"$MU,M,2", "$FT,6.5532,0.4572,0,240,1,1,2,3,4", "$OS,1,1,0,1", "$CE,255", "$NE,1", "$AC", "$SU", "$GO,0"}
@@ -47,15 +46,11 @@ Public Class SettingsTests
             ' The sensor read back the new values.
             dialog = OpenSetup(h)
             Assert.Equal({"4 mA", "If Distance < 4 mA, set to 3.5 mA", "Meters", "Off", "Open Tank", "Smooth", "Very Turbulent"}, Checked(dialog))
-            starts = GoCount(h)
+            starts = h.GoCount()
             Harness.Press(dialog, "Cancel")
-            Harness.WaitFor(Function() GoCount(h) = starts + 1)
+            Harness.WaitFor(Function() h.GoCount() = starts + 1)
         End Using
     End Sub
-
-    Private Shared Function GoCount(ByVal h As Harness) As Integer
-        Return Regex.Matches(h.NewLog, "SendCmdStr\(""\$GO,0""\)").Count
-    End Function
 
     <Fact>
     Public Sub EachHelpButtonShowsItsText()
@@ -95,7 +90,7 @@ Public Class SettingsTests
             dialog = Harness.WaitDialog(Of DistanceOffset)()
             Harness.OnUi(Sub() dialog.nudDistanceOffset.Value = 0.75D)
             Harness.Press(dialog, "OK")
-            Harness.WaitFor(Function() h.NewLog.Contains("SendCmdStr(""$SU"")") AndAlso GoCount(h) = 2, 30)
+            Harness.WaitFor(Function() h.NewLog.Contains("SendCmdStr(""$SU"")") AndAlso h.GoCount() = 2, 30)
             Assert.Contains("SendCmdStr(""$UO,0.75"")", h.NewLog)
             Assert.Contains("'$UO,0.75,0*", h.NewLog)
             Assert.Equal("0.75", Model.S200_CurrentSettings.UserOffset)
@@ -114,7 +109,7 @@ Public Class SettingsTests
             Harness.OnUi(Sub() dialog.cboBaudRate.SelectedItem = "9600")
             Harness.Press(dialog, "OK")
             Dim serial As ISerial = CType(Harness.Peek(h.Form, "ComSerial"), ISerial)
-            Harness.WaitFor(Function() serial.BaudRate = 9600 AndAlso GoCount(h) = 2, 30)
+            Harness.WaitFor(Function() serial.BaudRate = 9600 AndAlso h.GoCount() = 2, 30)
             Assert.Contains("'$BA,9600*", h.NewLog)
             Dim distance As String = Harness.OnUi(Function() h.Form.lblDiffSurface.Text)
             Harness.WaitFor(Function() h.Form.lblDiffSurface.Text <> distance, 10)
