@@ -1,4 +1,3 @@
-
 ''' <summary>
 ''' Issue 4: Setup Settings, distance offset, instrument baud rate, factory defaults, error replies.
 ''' </summary>
