@@ -617,9 +617,9 @@ Partial Public Class LiquidMeasurement
     Dim baud As Integer = CInt(item.Text)
     Dim theport As String = SelectedComPort
 
-    ' A baud rate change applies only when the checked menu port is the open port. Otherwise the
-    ' click is ignored.
-    If theport = ComPort Then
+    ' A baud rate change applies only when the checked menu port is the open port. Otherwise, and
+    ' with no port selected yet, the click is ignored.
+    If theport <> String.Empty AndAlso theport = ComPort Then
       If baud <= ComPortItems(theport) Then
         StopCheckConnectedTimer()
         AdjustConnectionInfoState(False)

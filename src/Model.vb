@@ -203,7 +203,7 @@ Public Class Model
 
     Public Shared StartupPosition As Point                      'To replace the NewLeft() and etc
     Public Shared ComPort As String
-    Public Shared BaudRate As Integer
+    Public Shared BaudRate As Integer = MAX_BAUD
     Public Shared LogFilePath As String = "."
     Public Shared S200_Password As String
     Public Shared EnableErrorBeepsFlag As Boolean

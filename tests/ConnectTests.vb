@@ -47,7 +47,7 @@ Public Class ConnectTests
         Using h As New Harness(sensorOptions:=Nothing)
             Dim form As LiquidMeasurement = h.OpenMainForm()
             h.Click(form.btnConnect)
-            Harness.Answer("Failed to connect to known TalmeRo unit!", "OK", 90)
+            Harness.Answer("Failed to connect to known", "OK", 90)
             Assert.Equal("Connect", Text(form.btnConnect))
             Assert.Equal(LiquidMeasurement.AWAIT_CONNECTION_TEXT, Text(form.ToolStripStatusLabel1))
             ' Three tries of $ST at each rate.
@@ -62,7 +62,7 @@ Public Class ConnectTests
             h.Click(form.btnConnect)
             Harness.WaitFor(Function() form.ToolStripStatusLabel1.Text.StartsWith("Connecting..."))
             h.Click(form.btnConnect)
-            Harness.Answer("Failed to connect to known TalmeRo unit!", "OK", 90)
+            Harness.Answer("Failed to connect to known", "OK", 90)
             ' The probe stopped at its first rate instead of trying all six.
             Assert.InRange(Regex.Matches(h.NewLog, "SendCmdStr\(""\$ST""\)").Count, 1, 3)
             Assert.Equal("Connect", Text(form.btnConnect))
@@ -107,22 +107,36 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub PortAndBaudMenusOpenReopenAndClose()
-        IO.File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "BaudRate=115200" & vbCrLf)
+        ' A first start: no INI, and Model's values as a new process has them.
+        IO.File.Delete(Harness.IniFile)
+        GetType(Model).TypeInitializer.Invoke(Nothing, Nothing)
         Using h As New Harness()
             Model.ComPort = String.Empty
             Dim form As LiquidMeasurement = h.OpenMainForm()
             Dim serial As ISerial = CType(Harness.Peek(form, "ComSerial"), ISerial)
+            Dim baudItem As ToolStripMenuItem = Harness.OnUi(Function() form.BaudRateToolStripMenuItems.DropDownItems.Cast(Of ToolStripMenuItem)().First(Function(i) i.Text = "19200"))
+            Harness.OnUi(Sub() baudItem.PerformClick())     ' no port selected yet: ignored
+            Assert.False(serial.IsOpen)
+
             Dim portItem As ToolStripMenuItem = Harness.OnUi(Function() CType(form.COMPortToolStripMenuItems.DropDownItems(0), ToolStripMenuItem))
             h.Click(portItem)
             Harness.WaitFor(Function() serial.IsOpen AndAlso portItem.Checked)
             Assert.Equal(115200, serial.BaudRate)
+            Assert.True(Harness.OnUi(Function() form.BaudRateToolStripMenuItems.DropDownItems.Cast(Of ToolStripMenuItem)().Single(Function(i) i.Checked).Text = "115200"))
 
-            Dim baudItem As ToolStripMenuItem = Harness.OnUi(Function() form.BaudRateToolStripMenuItems.DropDownItems.Cast(Of ToolStripMenuItem)().First(Function(i) i.Text = "9600"))
             h.Click(baudItem)
-            Harness.WaitFor(Function() serial.IsOpen AndAlso serial.BaudRate = 9600 AndAlso baudItem.Checked)
+            Harness.WaitFor(Function() serial.IsOpen AndAlso serial.BaudRate = 19200 AndAlso baudItem.Checked)
 
             h.Click(portItem)
             Harness.WaitFor(Function() Not serial.IsOpen AndAlso Not portItem.Checked)
+
+            h.Click(form.ExitToolStripMenuItem)
+            Harness.WaitFor(Function() form.IsDisposed)
+            Dim ini As String = IO.File.ReadAllText(Harness.IniFile)
+            Assert.Contains("ComPort=COM7", ini)
+            Assert.Contains("BaudRate=19200", ini)
+            form = h.OpenMainForm()
+            Assert.Equal({"COM7    USB", "19200"}, Harness.OnUi(Function() form.COMPortToolStripMenuItems.DropDownItems.Cast(Of ToolStripMenuItem)().Concat(form.BaudRateToolStripMenuItems.DropDownItems.Cast(Of ToolStripMenuItem)()).Where(Function(i) i.Checked).Select(Function(i) i.Text).ToArray()))
         End Using
     End Sub
 
@@ -131,7 +145,7 @@ Public Class ConnectTests
         Using h As New Harness(sensorOptions:="--jumper 11 --build 100")
             Dim form As LiquidMeasurement = h.OpenMainForm()
             h.Click(form.btnConnect)
-            Dim check As String = Harness.Answer("Incorrect CYVONEX Liquid Measurement Sensor", "OK", 40)
+            Dim check As String = Harness.Answer("Liquid Measurement Sensor to use with this tool", "OK", 40)
             Assert.Contains("Instrument does not support 4mA - 20mA current loop.", check)
             Assert.Contains("Instrument does not have the correct firmware.", check)
             Assert.DoesNotContain("$GO", h.NewLog)

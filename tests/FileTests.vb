@@ -37,13 +37,13 @@ Public Class FileTests
             h.OpenMainForm()
             ' The menu item is disabled until a sensor is connected; its handler refuses as well.
             Harness.Begin(Sub() h.Form.GetType().GetMethod("SaveSettingsToolStripMenuItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(h.Form, {Nothing, EventArgs.Empty}))
-            Harness.Answer("No TruSense unit detected to save settings from!", "OK")
+            Harness.Answer("unit detected to save settings from!", "OK")
 
             h.Connect()
             Dim file As String = Path.Combine(h.WorkDir, "tank.txt")
             SaveSettings(h, "Tank 4, north side", file)
             Dim saved As String = IO.File.ReadAllText(file)
-            For Each line As String In {"; User Comments:", ";    Tank 4, north side", "; TruSense Configuration: 'S330' (",
+            For Each line As String In {"; User Comments:", ";    Tank 4, north side", "Configuration: 'S330' (",
                                         "; '$ID,LEVEL-330,S330-1.14-113,04/25/2019,01", ";  - Model:         S330", ";  - Product:       LEVEL-330",
                                         ";  - FW Version:    1.14-113", ";  - FW Date:       04/25/2019", ";  - Serial Number: DS000123",
                                         ";  - Laser = Idle", ";  - System Error = OK", ";  - Aux Board: ", ";  - Logical Jumper = S330 Unit w/4-20mA."}

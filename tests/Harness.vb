@@ -271,7 +271,8 @@ Public Class Harness
                                                            Application.ExitThread()
                                                        End Sub)
         done.AsyncWaitHandle.WaitOne(10000)
-        For Each p As Process In Processes
+        ' The sensor before the port: without its port it ends by itself, between HasExited and Kill.
+        For Each p As Process In Enumerable.Reverse(Processes)
             If Not p.HasExited Then p.Kill()
             p.WaitForExit()
         Next

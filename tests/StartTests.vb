@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 
 ''' <summary>
 ''' Issue 2: start, remembered settings, the Help boxes, a PC without COM ports.
@@ -44,6 +45,32 @@ Public Class StartTests
             form = h.OpenMainForm()
             Assert.Empty(MenuTexts(form.BaudRateToolStripMenuItems, True))
             Assert.Equal("Awaiting Connection", Harness.OnUi(Function() form.ToolStripStatusLabel1.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExceptionBoxOkContinuesTheProgram()
+        File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "FormXPos=99999999999" & vbCrLf)
+        Using h As New Harness()
+            ' The program's own handlers and main form, joined as at its start.
+            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = Nothing
+            Dim all As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+            Harness.OnUi(Sub()
+                             app = New Global.Liquid_Measurement_Sensor.My.MyApplication()
+                             app.GetType().GetMethod("MyApplication_Startup", all).Invoke(app, {app, Nothing})
+                             app.GetType().GetMethod("OnCreateMainForm", all).Invoke(app, Nothing)
+                         End Sub)
+            Try
+                Dim form As LiquidMeasurement = Harness.OnUi(Function() Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement)
+                Harness.Begin(Sub() form.Show())
+                Assert.Contains("OverflowException", Harness.Answer("Global Exception", "OK"))
+                Threading.Thread.Sleep(2000)    ' a second box, or the program's end, would come now
+                Assert.True(Harness.OnUi(Function() form.Visible AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)))
+            Finally
+                RemoveHandler Application.ThreadException, CType([Delegate].CreateDelegate(GetType(Threading.ThreadExceptionEventHandler), app, "App_ThreadException"), Threading.ThreadExceptionEventHandler)
+                RemoveHandler AppDomain.CurrentDomain.UnhandledException, CType([Delegate].CreateDelegate(GetType(UnhandledExceptionEventHandler), app, "AppDomain_UnhandledException"), UnhandledExceptionEventHandler)
+                app.GetType().GetEvent("UnhandledException").RemoveEventHandler(app, [Delegate].CreateDelegate(GetType(ApplicationServices.UnhandledExceptionEventHandler), app, "MyApplication_UnhandledException"))
+            End Try
         End Using
     End Sub
 

@@ -20,6 +20,8 @@ Partial Class MyApplication
           Handles Me.UnhandledException
 
         ShowDebugOutput("MyApplication_UnhandledException", e.Exception)
+        ' Cancel has already ended the program in ShowDebugOutput; OK continues.
+        e.ExitApplication = False
     End Sub
 
     Private Sub App_ThreadException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
@@ -36,7 +38,15 @@ Partial Class MyApplication
         ShowDebugOutput("AppDomain_UnhandledException", CType(e.ExceptionObject, Exception))
     End Sub
 
+    ''' <summary>
+    ''' Mono keeps every Application.ThreadException handler (.NET Framework only the last one), so
+    ''' one exception can reach both handlers here: it is shown once.
+    ''' </summary>
+    Private Shared LastException As System.Exception
+
     Private Sub ShowDebugOutput(extype As String, ex As System.Exception)
+        If ex Is LastException Then Return
+        LastException = ex
         Dim Err_str As String
         Dim Indx As Integer
         Dim LM As Global.Liquid_Measurement_Sensor.LiquidMeasurement
