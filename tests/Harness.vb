@@ -229,11 +229,14 @@ Public Class Harness
     Public Shared ReadOnly Property LogText As String
         Get
             Dim logFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME)
-            If Not File.Exists(logFile) Then Return String.Empty
-            ' Shared for writing, so the program can go on logging while a test reads.
-            Using reader As New StreamReader(New FileStream(logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                Return reader.ReadToEnd()
-            End Using
+            ' Read on the UI thread, where the program logs: Mono may refuse the program's append
+            ' (sharing violation) while another thread has the file open.
+            Return OnUi(Function()
+                            If Not File.Exists(logFile) Then Return String.Empty
+                            Using reader As New StreamReader(New FileStream(logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                                Return reader.ReadToEnd()
+                            End Using
+                        End Function)
         End Get
     End Property
 
