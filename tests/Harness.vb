@@ -257,7 +257,11 @@ Public Class Harness
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         ready.WaitOne()
-        If Not AgentStarted Then DataReceivedAgent.Agent.Main()
+        If Not AgentStarted Then
+            DataReceivedAgent.Agent.Main()
+            ' A log of this run only: the program appends to it for good, and the tests read it whole.
+            File.Delete(Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME))
+        End If
         AgentStarted = True
     End Sub
 
