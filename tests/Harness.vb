@@ -226,14 +226,15 @@ Public Class Harness
         Return Text.RegularExpressions.Regex.Matches(NewLog, "SendCmdStr\(""\$GO,0""\)").Count
     End Function
 
+    Private Shared ReadOnly LogFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME)
+
     Public Shared ReadOnly Property LogText As String
         Get
-            Dim logFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME)
             ' Read on the UI thread, where the program logs: Mono may refuse the program's append
             ' (sharing violation) while another thread has the file open.
             Return OnUi(Function()
-                            If Not File.Exists(logFile) Then Return String.Empty
-                            Using reader As New StreamReader(New FileStream(logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                            If Not File.Exists(LogFile) Then Return String.Empty
+                            Using reader As New StreamReader(New FileStream(LogFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                                 Return reader.ReadToEnd()
                             End Using
                         End Function)
@@ -260,7 +261,7 @@ Public Class Harness
         If Not AgentStarted Then
             DataReceivedAgent.Agent.Main()
             ' A log of this run only: the program appends to it for good, and the tests read it whole.
-            File.Delete(Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), LiquidMeasurement.LOGFILE_NAME))
+            File.Delete(LogFile)
         End If
         AgentStarted = True
     End Sub
