@@ -168,6 +168,9 @@ Public Class Commands
 
     Public Shared Function SendCmdWait(ByVal CmdID As Integer, ByVal Setting As String, _
                                        ByVal Wait As Integer, ByVal WaitCmd As Boolean) As Boolean
+        ' A command that SendCmd's filter skips is not sent and gets no response, so it counts as
+        ' answered; a sent one has ResponseID reset by SendCmdStr.
+        LiquidMeasurement.ResponseID = CmdID
         Dim Success As Boolean = SendCmd(CmdID, Setting)
 
         If Success Then

@@ -91,7 +91,7 @@ Partial Public Class LiquidMeasurement
             ' port name.
             Dim devName As Integer = 12
             For i As Integer = devName To kk - 1
-                strdevicename.Append(Marshal.ReadByte(lParam, i))
+                strdevicename.Append(ChrW(Marshal.ReadByte(lParam, i)))
             Next
             Debug.Print(strdevicename.ToString())
         End If
@@ -484,9 +484,9 @@ Partial Public Class LiquidMeasurement
                     End If
                     ' Slot 0 of both arrays is kept for the selected port so it is tried first.
                     ' For example, ports COM1, COM3, COM4 with COM3 selected give COM3, COM1,
-                    ' COM4.
-                    Dim CompressPortChoices(PortNames.Length - 1) As String     'The list of com ports to try
-                    Dim CompressPorts(PortNames.Length - 1) As String           'The list of com ports only 
+                    ' COM4. One slot more than the ports holds a selected port that is gone.
+                    Dim CompressPortChoices(PortNames.Length) As String     'The list of com ports to try
+                    Dim CompressPorts(PortNames.Length) As String           'The list of com ports only 
                     Dim idx As Integer = 0
 
                     For Each Port As String In PortNames                        'Get a list of all COM ports and build the array used to figure out which is the TalmeRo
@@ -498,6 +498,7 @@ Partial Public Class LiquidMeasurement
                             ' role.
                             If TempSelectPort = Nothing Then TempSelectPort = strippedportname
                             CompressPorts(idx) = TempSelectPort
+                            CompressPortChoices(idx) = TempSelectPort
                             idx += 1
                         End If
 

@@ -250,7 +250,7 @@ Partial Public Class LiquidMeasurement
                 Case LatestSerialNum = String.Empty 'device no longer there/cable swapping?
                     msg = "The instrument has been powered off or the cable disconnected." & vbCrLf
                     msg &= "Power on or connect cable and click 'Connect' to connect to the instrument." & vbCrLf
-                Case LatestSerialNum <> TrackedSerialNum AndAlso TrackedSerialNum <> CurrentUnit.SerialNum 'did not get this instrument?
+                Case LatestSerialNum <> TrackedSerialNum OrElse TrackedSerialNum <> CurrentUnit.SerialNum 'did not get this instrument?
                     msg = "The instrument has been changed." & vbCrLf
                     msg &= "Click 'Connect' to connect to the changed instrument." & vbCrLf
             End Select

@@ -46,9 +46,9 @@ Partial Public Class LiquidMeasurement
                 ' stay 0.
                 Select Case UnitFW.Length - 1
                     Case 0
-                        Single.TryParse(UnitFW(0), CurrentUnit.VersionNum)
+                        Single.TryParse(UnitFW(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, CurrentUnit.VersionNum)
                     Case 1
-                        Single.TryParse(UnitFW(0), CurrentUnit.VersionNum)
+                        Single.TryParse(UnitFW(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, CurrentUnit.VersionNum)
                         Integer.TryParse(UnitFW(1), CurrentUnit.BuildNum)
 
                 End Select
@@ -103,9 +103,9 @@ Partial Public Class LiquidMeasurement
 
                 Select Case UnitFW.Length - 1
                     Case 0
-                        Single.TryParse(UnitFW(0), CurrentUnit.VersionNum)
+                        Single.TryParse(UnitFW(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, CurrentUnit.VersionNum)
                     Case 1
-                        Single.TryParse(UnitFW(0), CurrentUnit.VersionNum)
+                        Single.TryParse(UnitFW(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, CurrentUnit.VersionNum)
                         Integer.TryParse(UnitFW(1), CurrentUnit.BuildNum)
 
                 End Select

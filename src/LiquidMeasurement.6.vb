@@ -121,9 +121,9 @@ Partial Public Class LiquidMeasurement
                                 S200_CurrentSettings.InstrumentStatus.Password = Msg(3)
 
                                 If Msg(3) = "0" Then
-                                    PasswordNeeded = True
-                                Else
                                     PasswordNeeded = False
+                                Else
+                                    PasswordNeeded = True
                                 End If
 
                                 If Msg(2) <> "0" Then
@@ -561,6 +561,7 @@ Partial Public Class LiquidMeasurement
                                 If MsgOK Then S200_CurrentSettings.CurrentLoopSetting.ErrorHandling = Msg(4)
                                 S200_CurrentSettings.CurrentLoopSetting.NumMeasurements = Msg(5)
 
+                                MsgOK = True
                                 Select Case Msg(6)
                                     Case "0" 'NONE
                                     Case "1" 'CURRENT LOOP
@@ -573,6 +574,7 @@ Partial Public Class LiquidMeasurement
                                 End Select
                                 If MsgOK Then S200_CurrentSettings.CurrentLoopSetting.HART_Setting.PV = Msg(6)
 
+                                MsgOK = True
                                 Select Case Msg(7)
                                     Case "0" 'NONE
                                     Case "1" 'CURRENT LOOP
@@ -585,6 +587,7 @@ Partial Public Class LiquidMeasurement
                                 End Select
                                 If MsgOK Then S200_CurrentSettings.CurrentLoopSetting.HART_Setting.SV = Msg(7)
 
+                                MsgOK = True
                                 Select Case Msg(8)
                                     Case "0" 'NONE
                                     Case "1" 'CURRENT LOOP
@@ -597,6 +600,7 @@ Partial Public Class LiquidMeasurement
                                 End Select
                                 If MsgOK Then S200_CurrentSettings.CurrentLoopSetting.HART_Setting.TV = Msg(8)
 
+                                MsgOK = True
                                 Select Case Msg(9)
                                     Case "0" 'NONE
                                     Case "1" 'CURRENT LOOP

@@ -93,7 +93,7 @@ Partial Public Class LiquidMeasurement
                 Case "31"
                     tstr = String.Format("Error: Flash Update Not Allowed: '{0}'", SetTextMessage(lastCmd, errorID_Str, errorItem))
                 Case "32"
-                    Debug.Print("Error: Try Later - Not Ready to Exec: '{0}'", SetTextMessage(lastCmd, errorID_Str, errorItem))
+                    tstr = String.Format("Error: Try Later - Not Ready to Exec: '{0}'", SetTextMessage(lastCmd, errorID_Str, errorItem))
 
                 Case "33"
                     tstr = String.Format("Error: Code Protected: '{0}'", SetTextMessage(lastCmd, errorID_Str, errorItem))

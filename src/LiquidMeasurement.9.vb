@@ -165,13 +165,17 @@ Partial Public Class LiquidMeasurement
         End If
 
         If S200ChangedItems.PulsesPerMeasurementChanged Then
-            ' The PPM command is picked by measure mode, not by the PPM value. Here mode 2 always
-            ' uses PPM_ILR and ignores the build number.
+            ' The PPM command is picked by measure mode, not by the PPM value. Mode 2 picks it by
+            ' build number, as a measure mode change does.
             tempPPM = Model.S200_CurrentSettings.MeasureMode
             If tempPPM = "0" OrElse tempPPM = "1" Then
                 tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.PPM_CMD, Model.S200_CurrentSettings.PPM))
             ElseIf tempPPM = "2" Then
-                tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.PPM_ILR_CMD, Model.S200_CurrentSettings.PPM_ILR))
+                If Model.CurrentUnit.BuildNum > 37 Then
+                    tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.PPM_CMD, Model.S200_CurrentSettings.PPM))
+                Else
+                    tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.PPM_ILR_CMD, Model.S200_CurrentSettings.PPM_ILR))
+                End If
             ElseIf tempPPM = "4" Then
                 tempQueue.Enqueue(New S200_Module.CmdItem(S200_Module.Commands.PPM_CMD, Model.S200_CurrentSettings.PPM))            'PPM for Liquid sense
             End If

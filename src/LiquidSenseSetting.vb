@@ -623,8 +623,8 @@ Public Class LiquidSenseSetting
         If CDec(decimals) < nudDecimals.Minimum Then
             nudDecimals.Value = nudDecimals.Minimum
         ElseIf CDec(decimals) > nudDecimals.Maximum Then
-            ' Don't allow value for decimals to exceed min set beyond.
-            nudDecimals.Value = nudDecimals.Minimum
+            ' Don't allow value for decimals to exceed the maximum.
+            nudDecimals.Value = nudDecimals.Maximum
         Else
             nudDecimals.Value = decimals
         End If

@@ -149,18 +149,18 @@ Public Class Serial
     End Sub
 
     ''' <summary>
-    ''' Nothing means a callback was cleared. Any other value adds one more PinChanged subscription,
-    ''' so each non-Nothing call makes Comm_PinChanged run once more per event.
+    ''' Nothing means a callback was cleared. One PinChanged subscription serves every callback: it
+    ''' is added with the first and removed when the last is cleared.
     ''' </summary>
     Private Sub AdjustHandlerCount(ByVal adj As Object)
         If adj Is Nothing Then
             If HandlerCount > 0 Then HandlerCount -= 1
-            If HandlerCount > 0 Then
+            If HandlerCount = 0 Then
                 RemoveHandler Comm.PinChanged, AddressOf Comm_PinChanged
             End If
         Else
             HandlerCount += 1
-            AddHandler Comm.PinChanged, AddressOf Comm_PinChanged
+            If HandlerCount = 1 Then AddHandler Comm.PinChanged, AddressOf Comm_PinChanged
         End If
     End Sub
 
@@ -335,6 +335,7 @@ Public Class Serial
                     End If
                 Next
             End If
+            keyValue.Close()
         Catch ex As Exception
             msgstr = "Invalid registry item:" & vbCrLf & sSectionKey & vbCrLf & ex.Message
             FilesSupport.LogInfo(msgstr)
@@ -534,7 +535,7 @@ Public Class Serial
                     ' "{0,-8}" pads "COM4" to "COM4    BT", the same width as the registry form
                     ' "COM" plus five characters. Either way the name ends in " BT", which is the
                     ' test NonBluetoothPortNames uses.
-                    If portUnused.StartsWith(portValue) AndAlso portUnused.Contains("BT") Then
+                    If portUnused.StartsWith(portValue & " ") AndAlso portUnused.Contains("BT") Then
                         comPorts.Add(String.Format("{0,-8}{1}", portValue, "BT"))
                         hasPort = True
                         Exit For
@@ -814,8 +815,8 @@ Public Class Serial
 
     ''' <summary>
     ''' The CTS callback receives the inverse of CtsHolding, while DSR and DCD callbacks receive the
-    ''' level unchanged. The Static counter is never reset by time, so any 11 events remove one
-    ''' PinChanged subscription. Others added by AdjustHandlerCount stay attached.
+    ''' level unchanged. The Static counter is never reset by time, so any 11 events remove the
+    ''' PinChanged subscription.
     ''' </summary>
     Private Sub Comm_PinChanged(ByVal sender As Object, ByVal e As System.IO.Ports.SerialPinChangedEventArgs)
         'This is raised when the pins change on the ComPort

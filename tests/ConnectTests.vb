@@ -43,6 +43,21 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
+    Public Sub ConnectReadsTheFirmwareVersionOnACommaDecimalPC()
+        ' The culture of a PC whose threads take no other.
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using h As New Harness()
+                h.OpenMainForm()
+                h.Connect()
+                Assert.Equal(1.14F, Model.CurrentUnit.VersionNum)
+            End Using
+        Finally
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ConnectWithoutSensorTriesEachBaudAndGivesUp()
         Using h As New Harness(sensorOptions:=Nothing)
             Dim form As LiquidMeasurement = h.OpenMainForm()

@@ -41,6 +41,8 @@ Public Class SettingsTests
             For Each sent As String In {"$MU,M,2", "$FT,6.5532,0.4572,0,240,1,1,2,3,4", "$OS,1,1,0,1", "$CE,255", "$NE,1", "$AC", "$SU", "$GO,0"}
                 Assert.Contains("SendCmdStr(""" & sent & """)", h.NewLog)
             Next
+            ' The sensor's password is disabled ($IS,0,0,0): no password steps or restart.
+            Assert.DoesNotContain("SendCmdStr(""$PU,", h.NewLog)
 
             ' The sensor read back the new values.
             dialog = OpenSetup(h)
@@ -149,6 +151,8 @@ Public Class SettingsTests
             Harness.WaitFor(Function() h.NewLog.Contains("Error: Out-of-Range: '$MM,9'"), 5)
             Harness.OnUi(Sub() Commands.SendCmdStrWait("$XX", 500))
             Harness.WaitFor(Function() h.NewLog.Contains("Error: Undefined Command: '$XX'"), 5)
+            ' A command the unit's build does not take (LF, build 113) is skipped, and counts as answered.
+            Assert.True(Harness.OnUi(Function() Commands.SendCmdWait(40, 300, True)))
         End Using
     End Sub
 

@@ -48,18 +48,31 @@ Public Class StartTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The program's own handlers and main form, joined as at its start.
+    ''' </summary>
+    Private Shared Function StartAsTheProgram() As Global.Liquid_Measurement_Sensor.My.MyApplication
+        Return Harness.OnUi(Function()
+                                Dim app As New Global.Liquid_Measurement_Sensor.My.MyApplication()
+                                app.GetType().GetMethod("MyApplication_Startup", All).Invoke(app, {app, Nothing})
+                                app.GetType().GetMethod("OnCreateMainForm", All).Invoke(app, Nothing)
+                                Return app
+                            End Function)
+    End Function
+
+    Private Const All As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Sub RemoveHandlers(ByVal app As Global.Liquid_Measurement_Sensor.My.MyApplication)
+        RemoveHandler Application.ThreadException, CType([Delegate].CreateDelegate(GetType(Threading.ThreadExceptionEventHandler), app, "App_ThreadException"), Threading.ThreadExceptionEventHandler)
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, CType([Delegate].CreateDelegate(GetType(UnhandledExceptionEventHandler), app, "AppDomain_UnhandledException"), UnhandledExceptionEventHandler)
+        app.GetType().GetEvent("UnhandledException").RemoveEventHandler(app, [Delegate].CreateDelegate(GetType(ApplicationServices.UnhandledExceptionEventHandler), app, "MyApplication_UnhandledException"))
+    End Sub
+
     <Fact>
     Public Sub ExceptionBoxOkContinuesTheProgram()
         File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "FormXPos=99999999999" & vbCrLf)
         Using h As New Harness()
-            ' The program's own handlers and main form, joined as at its start.
-            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = Nothing
-            Dim all As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-            Harness.OnUi(Sub()
-                             app = New Global.Liquid_Measurement_Sensor.My.MyApplication()
-                             app.GetType().GetMethod("MyApplication_Startup", all).Invoke(app, {app, Nothing})
-                             app.GetType().GetMethod("OnCreateMainForm", all).Invoke(app, Nothing)
-                         End Sub)
+            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram()
             Try
                 Dim form As LiquidMeasurement = Harness.OnUi(Function() Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement)
                 Harness.Begin(Sub() form.Show())
@@ -67,9 +80,35 @@ Public Class StartTests
                 Threading.Thread.Sleep(2000)    ' a second box, or the program's end, would come now
                 Assert.True(Harness.OnUi(Function() form.Visible AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)))
             Finally
-                RemoveHandler Application.ThreadException, CType([Delegate].CreateDelegate(GetType(Threading.ThreadExceptionEventHandler), app, "App_ThreadException"), Threading.ThreadExceptionEventHandler)
-                RemoveHandler AppDomain.CurrentDomain.UnhandledException, CType([Delegate].CreateDelegate(GetType(UnhandledExceptionEventHandler), app, "AppDomain_UnhandledException"), UnhandledExceptionEventHandler)
-                app.GetType().GetEvent("UnhandledException").RemoveEventHandler(app, [Delegate].CreateDelegate(GetType(ApplicationServices.UnhandledExceptionEventHandler), app, "MyApplication_UnhandledException"))
+                RemoveHandlers(app)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WorkerThreadExceptionBoxStopsTheMainFormsTimers()
+        File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "ComPort=COM7" & vbCrLf & "BaudRate=115200" & vbCrLf)
+        Using h As New Harness()
+            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram()
+            Try
+                h.Form = Harness.OnUi(Function() Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement)
+                Harness.Begin(Sub() h.Form.Show())
+                h.Connect()
+                ' A fault in a reply handler reaches the domain's handler on the serial port's thread.
+                Dim worker As New Threading.Thread(Sub()
+                                                       Try
+                                                           app.GetType().GetMethod("AppDomain_UnhandledException", All).Invoke(app, {Nothing, New UnhandledExceptionEventArgs(New FormatException("reply"), False)})
+                                                       Catch ex As Exception
+                                                       End Try
+                                                   End Sub) With {.IsBackground = True}
+                worker.Start()
+                Dim box As Form = Harness.WaitDialog()
+                Assert.Contains("FormatException", Harness.DialogText(box))
+                Assert.False(Harness.OnUi(Function() h.Form.Timer4.Enabled))     ' the connection watch
+                Harness.Press(box, "OK")
+                Assert.True(worker.Join(5000))
+            Finally
+                RemoveHandlers(app)
             End Try
         End Using
     End Sub

@@ -35,7 +35,12 @@ Partial Class MyApplication
     End Sub
 
     Private Sub AppDomain_UnhandledException(ByVal sender As Object, ByVal e As System.UnhandledExceptionEventArgs)
-        ShowDebugOutput("AppDomain_UnhandledException", CType(e.ExceptionObject, Exception))
+        ' From a worker thread too: marshalled to the main form's thread, as App_ThreadException does.
+        If MainForm.InvokeRequired Then
+            MainForm.Invoke(New Action(Of Object, System.UnhandledExceptionEventArgs)(AddressOf Me.AppDomain_UnhandledException), sender, e)
+        Else
+            ShowDebugOutput("AppDomain_UnhandledException", CType(e.ExceptionObject, Exception))
+        End If
     End Sub
 
     ''' <summary>

@@ -134,7 +134,7 @@ Module Sensor
             t += 1
             Dim strength As Integer = CInt(1200 + 800 * Math.Sin(t / 10))
             Dim decimals As String = State("MU").Split(","c)(1)
-            Send(String.Format("DF,{0},{1:F3},{2}", distance.ToString("F" & decimals), distance * 2.0336, strength))
+            Send(String.Format(Globalization.CultureInfo.InvariantCulture, "DF,{0},{1:F3},{2}", distance.ToString("F" & decimals, Globalization.CultureInfo.InvariantCulture), distance * 2.0336, strength))
         Loop
     End Sub
 
