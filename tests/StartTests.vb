@@ -49,15 +49,18 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' The program's own handlers and main form, joined as at its start.
+    ''' The program's own handlers and main form (h.Form), joined and shown as at its start.
     ''' </summary>
-    Private Shared Function StartAsTheProgram() As Global.Liquid_Measurement_Sensor.My.MyApplication
-        Return Harness.OnUi(Function()
-                                Dim app As New Global.Liquid_Measurement_Sensor.My.MyApplication()
-                                app.GetType().GetMethod("MyApplication_Startup", All).Invoke(app, {app, Nothing})
-                                app.GetType().GetMethod("OnCreateMainForm", All).Invoke(app, Nothing)
-                                Return app
-                            End Function)
+    Private Shared Function StartAsTheProgram(ByVal h As Harness) As Global.Liquid_Measurement_Sensor.My.MyApplication
+        Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = Harness.OnUi(Function()
+                                                                                       Dim created As New Global.Liquid_Measurement_Sensor.My.MyApplication()
+                                                                                       created.GetType().GetMethod("MyApplication_Startup", All).Invoke(created, {created, Nothing})
+                                                                                       created.GetType().GetMethod("OnCreateMainForm", All).Invoke(created, Nothing)
+                                                                                       h.Form = Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement
+                                                                                       Return created
+                                                                                   End Function)
+        Harness.Begin(Sub() h.Form.Show())
+        Return app
     End Function
 
     Private Const All As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
@@ -72,13 +75,11 @@ Public Class StartTests
     Public Sub ExceptionBoxOkContinuesTheProgram()
         File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "FormXPos=99999999999" & vbCrLf)
         Using h As New Harness()
-            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram()
+            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram(h)
             Try
-                Dim form As LiquidMeasurement = Harness.OnUi(Function() Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement)
-                Harness.Begin(Sub() form.Show())
                 Assert.Contains("OverflowException", Harness.Answer("Global Exception", "OK"))
                 Threading.Thread.Sleep(2000)    ' a second box, or the program's end, would come now
-                Assert.True(Harness.OnUi(Function() form.Visible AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)))
+                Assert.True(Harness.OnUi(Function() h.Form.Visible AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)))
             Finally
                 RemoveHandlers(app)
             End Try
@@ -89,10 +90,8 @@ Public Class StartTests
     Public Sub WorkerThreadExceptionBoxStopsTheMainFormsTimers()
         File.WriteAllText(Harness.IniFile, "[Config]" & vbCrLf & "ComPort=COM7" & vbCrLf & "BaudRate=115200" & vbCrLf)
         Using h As New Harness()
-            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram()
+            Dim app As Global.Liquid_Measurement_Sensor.My.MyApplication = StartAsTheProgram(h)
             Try
-                h.Form = Harness.OnUi(Function() Global.Liquid_Measurement_Sensor.My.MyProject.Forms.LiquidMeasurement)
-                Harness.Begin(Sub() h.Form.Show())
                 h.Connect()
                 ' A fault in a reply handler reaches the domain's handler on the serial port's thread.
                 Dim worker As New Threading.Thread(Sub()
