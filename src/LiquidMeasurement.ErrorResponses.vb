@@ -71,7 +71,7 @@ Partial Public Class LiquidMeasurement
                 Case "20"
                     ' While probing, code 20 is passed on to ProbeUnit and tstr stays empty.
                     If ProbingUnit Then
-                        ProbeUnit(1)
+                        ProbeUnit(PROBE_RESP)
                     Else
                         errorItem = "$"
                         tstr = String.Format("Error: Undefined Command: '{0}'", SetTextMessage(lastCmd, errorID_Str, errorItem))

@@ -1,11 +1,8 @@
 #Region "Imports"
 
-Imports Printing
-Imports Support
 Imports System.Drawing
 Imports System.Drawing.Color
 Imports System.Windows.Forms
-Imports Model
 
 #End Region
 
@@ -14,9 +11,7 @@ Partial Public Class LiquidMeasurement
 
 #Region "Handle TrueSense Responses"
 
-    Private c As System.Text.StringBuilder
-    Private n As Boolean
-    Private r As Integer
+    Private ProbeResult As Integer
 
     ''' <summary>
     ''' Returns True when the reply is handled here and should not be shown, and False when the

@@ -176,9 +176,9 @@ Partial Public Class LiquidMeasurement
                         Select Case RcvdMsg
                             Case "OK"
                                 ' While probing, each OK moves the probe on by calling
-                                ' ProbeUnit(1).
+                                ' ProbeUnit(PROBE_RESP).
                                 If ProbingUnit Then
-                                    ProbeUnit(1)
+                                    ProbeUnit(PROBE_RESP)
                                 End If
                                 h = True
                             Case "ID"

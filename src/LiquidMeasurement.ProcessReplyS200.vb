@@ -8,7 +8,6 @@ Imports System.Threading
 Imports Liquid_Measurement_Sensor.FilesSupport
 Imports Liquid_Measurement_Sensor.Support
 Imports Liquid_Measurement_Sensor.S200_Module
-Imports Liquid_Measurement_Sensor.SDI12_HART
 
 Partial Public Class LiquidMeasurement
     Inherits System.Windows.Forms.Form
@@ -63,7 +62,7 @@ Partial Public Class LiquidMeasurement
 
                     Select Case Msg(0) 'data type or event.
                         Case "OK"
-                            If ProbingUnit Then ProbeUnit(1)
+                            If ProbingUnit Then ProbeUnit(PROBE_RESP)
                             MsgOK = True
 
                         Case "DF"

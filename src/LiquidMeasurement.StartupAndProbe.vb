@@ -442,7 +442,7 @@ Partial Public Class LiquidMeasurement
 #Region " Data Related "
 
     ''' <summary>
-    ''' Process 0 runs the whole search. Processes 1 to 3 only store their value in r, which ends
+    ''' Process 0 runs the whole search. Processes 1 to 3 only store their value in ProbeResult, which ends
     ''' the wait loop of a search already in progress. Processes 1 and 3 also stop Timer3; process 2
     ''' does not.
     ''' </summary>
@@ -453,11 +453,11 @@ Partial Public Class LiquidMeasurement
         Dim PortNames As String() = New String(-1) {} ' Initialize ComPorts array to contain zero strings
 
         Select Case Process
-            Case 0
+            Case PROBE_START
 
-                ' r is reset so a 3 left over from an earlier abort does not end this search at
-                ' once.
-                r = 0  'Init these here.
+                ' ProbeResult is reset so an abort left over from an earlier search does not end this
+                ' search at once.
+                ProbeResult = PROBE_START  'Init these here.
                 Try
                     TestModel = 0
                     Model.DevicePicture.Model = String.Empty '  no model was detected.
@@ -538,17 +538,17 @@ Partial Public Class LiquidMeasurement
                             If SelectComPort(CompressPorts(idx), ArraySpeeds(x)) Then
                                 Dim attempts As Integer = 0
                                 Do
-                                    If r <> 3 Then
-                                        If Not Commands.SendCmd(999) Then Exit Do
+                                    If ProbeResult <> PROBE_ABORT Then
+                                        If Not Commands.SendCmd(PROBE_CMD) Then Exit Do
                                         Timer3.Interval = Model.CmdDelay
                                         Timer3.Start()
 
-                                        If r <> 3 Then
-                                            r = 0
+                                        If ProbeResult <> PROBE_ABORT Then
+                                            ProbeResult = PROBE_START
                                             ' DoEvents lets the response handler and Timer3 run;
-                                            ' they call ProbeUnit with 1, 2 or 3, which sets r and
+                                            ' they call ProbeUnit with 1, 2 or 3, which sets ProbeResult and
                                             ' ends this wait.
-                                            Do While r = 0
+                                            Do While ProbeResult = PROBE_START
                                                 Application.DoEvents()
                                             Loop
                                             ' if we are able to get a viable response then we have found the unit
@@ -556,8 +556,8 @@ Partial Public Class LiquidMeasurement
                                         End If
                                     End If
 
-                                    Select Case r
-                                        Case 1
+                                    Select Case ProbeResult
+                                        Case PROBE_RESP
                                             ' TestModel was reset to 0 when the search started, so
                                             ' only a model value set while command 0 is handled
                                             ' can pass the check below.
@@ -572,7 +572,7 @@ Partial Public Class LiquidMeasurement
                                             End Select
                                             Exit Do
 
-                                        Case 3
+                                        Case PROBE_ABORT
                                             ' Pushing both loop variables past their bounds ends
                                             ' both For loops after Exit Do.
                                             idx = UBound(CompressPorts) + 1 'Make sure we exit both loops by making idx too big for outer loop.
@@ -580,7 +580,7 @@ Partial Public Class LiquidMeasurement
                                             UpdateStatusBar("Connection Aborted!")
                                             Exit Do 'Out of both loops.
 
-                                        ' Any result other than 1 or 3 counts as a failed try, and
+                                        ' Any result other than a reply or an abort counts as a failed try, and
                                         ' the port is left after three of them.
                                         Case Else
                                             attempts += 1 'Force an exit out of this loop if we have sent too many commands.
@@ -611,16 +611,16 @@ Partial Public Class LiquidMeasurement
                 FilesSupport.LogInfo("ProbingUnit Finished Failed")
                 Return False 'Show failure
 
-            Case 1
+            Case PROBE_RESP
                 Timer3.Stop()
-                r = Process
+                ProbeResult = Process
 
-            Case 2
-                r = Process
+            Case PROBE_TIMEOUT
+                ProbeResult = Process
 
-            Case 3
+            Case PROBE_ABORT
                 Timer3.Stop()
-                r = Process 'Done
+                ProbeResult = Process 'Done
         End Select
 
         ' This result only has meaning for Process 0; values 1 to 3 always return False.
@@ -636,7 +636,7 @@ Partial Public Class LiquidMeasurement
             InRetrieval = True
             SetConnectCaption(False)
 
-            If ProbeUnit(0) Then 'This should open the port if not already opened!
+            If ProbeUnit(PROBE_START) Then 'This should open the port if not already opened!
                 Me.Cursor = Cursors.Default
 
                 UpdateStatusBar("Connected!")

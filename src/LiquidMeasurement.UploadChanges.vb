@@ -10,7 +10,6 @@ Partial Public Class LiquidMeasurement
     ''' </summary>
     Private Sub UploadChangedSettingsS200()
         Dim tempQueue As New Queue(Of S200_Module.CmdItem)
-        Dim tempCmd As S200_Module.CmdItem
         Dim tempParams, tempMeasureMode, tempTargetMode, tempLongRange, tempManualStart, tempRemoteTrigger, tempBanner, tempUnits, tempTimeOn, tempErrorFormat, tempPPM As String
         Dim tempArray() As String
 
