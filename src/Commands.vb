@@ -38,7 +38,8 @@ Public Class Commands
         ' the full command table. Any other model, including one not yet identified, can only send
         ' -1, 999, 0 and 57.
         Select Case LiquidMeasurement.TestModel
-            Case 200, 210, 230, 310, 330
+            Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+             Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
                 ' This filter drops commands the unit's build or mode doesn't support. It returns
                 ' True without sending, so callers treat a skipped command as a success and carry
                 ' on. For example, BuildNum 113 skips 40, 41 and 42 but sends 48, 49 and 50.

@@ -227,8 +227,8 @@ Partial Public Class LiquidMeasurement
             If SendCmd(CmdTbl(ndx).Cmd, CmdTbl(ndx).Param) Then
                 ' check for a model with baud rate param. If so, pause, then change comport speed
                 Select Case TestModel
-                    Case 200, 210, 230, _
-                        310, 330
+                    Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+                     Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
                         ' Command 27 with a non-empty parameter is a baud rate change. Each
                         ' wait loop ends only when Timer3 is disabled. Command 25 is sent
                         ' between the two waits, and only then is the local port reopened at
@@ -281,8 +281,8 @@ Partial Public Class LiquidMeasurement
         ' Only these TestModel values support uploading; any other value shows a warning
         ' instead.
         Select Case TestModel
-            Case 200, 210, 230, _
-                310, 330
+            Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+             Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
                 UploadChangedSettingsS200()
             Case Else
                 MsgBox("No TruSense unit detected to upload settings to!", MsgBoxStyle.Exclamation, "Upload Changed Settings")

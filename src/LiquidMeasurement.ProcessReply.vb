@@ -19,7 +19,7 @@ Partial Public Class LiquidMeasurement
             ' The five-field form carries no product, so an empty product is passed and only model
             ' 200 is accepted.
             TestModel = CheckIdModel("", UnitFW(0))
-            If TestModel = 200 Then
+            If TestModel = Model.CoreTypes.MODEL_S200 Then
                 '------------------------------------------------------------------------------
                 DL = DevicePicture
                 ClearItemVals()
@@ -78,17 +78,19 @@ Partial Public Class LiquidMeasurement
             UnitFW = IDmsg(2).Split("-".ToCharArray, 2, StringSplitOptions.RemoveEmptyEntries)
             TestModel = CheckIdModel(IDmsg(1), UnitFW(0))
             ' The six-field form carries the product in field 1 and accepts five models.
-            If TestModel = 200 OrElse TestModel = 210 OrElse TestModel = 230 OrElse TestModel = 310 OrElse TestModel = 330 Then
+            If TestModel = Model.CoreTypes.MODEL_S200 OrElse TestModel = Model.CoreTypes.MODEL_S210 OrElse
+                TestModel = Model.CoreTypes.MODEL_S230 OrElse TestModel = Model.CoreTypes.MODEL_S310 OrElse
+                TestModel = Model.CoreTypes.MODEL_S330 Then
                 DL = DevicePicture
                 ClearItemVals()
                 DevicePicture = DL
                 With DevicePicture
                     Select Case TestModel
-                        Case 200 : .Model = "S200"
-                        Case 210 : .Model = "S210"
-                        Case 230 : .Model = "S230"
-                        Case 310 : .Model = "S310"
-                        Case 330 : .Model = "S330"
+                        Case Model.CoreTypes.MODEL_S200 : .Model = "S200"
+                        Case Model.CoreTypes.MODEL_S210 : .Model = "S210"
+                        Case Model.CoreTypes.MODEL_S230 : .Model = "S230"
+                        Case Model.CoreTypes.MODEL_S310 : .Model = "S310"
+                        Case Model.CoreTypes.MODEL_S330 : .Model = "S330"
                     End Select
                 End With
 
@@ -151,7 +153,9 @@ Partial Public Class LiquidMeasurement
         End If
         ' Once an ID reply sets one of these models, every later reply goes to ProcessReplyS200.
         ' This routine only parses replies while TestModel holds some other value, such as 0.
-        If (TestModel = 200) OrElse (TestModel = 210) OrElse (TestModel = 230) OrElse (TestModel = 310) OrElse (TestModel = 330) Then
+        If (TestModel = Model.CoreTypes.MODEL_S200) OrElse (TestModel = Model.CoreTypes.MODEL_S210) OrElse
+            (TestModel = Model.CoreTypes.MODEL_S230) OrElse (TestModel = Model.CoreTypes.MODEL_S310) OrElse
+            (TestModel = Model.CoreTypes.MODEL_S330) Then
             ProcessReplyS200(Input_data)
             Exit Sub
         Else

@@ -221,16 +221,16 @@ Partial Public Class LiquidMeasurement
                                 S200_CurrentSettings.AuxBoardStatus.FactorySetting = Convert.ToInt32(Msg(3), 16)
 
                                 'Set Test Model according to Factory Setting
-                                If TestModel < 310 Then
+                                If TestModel < Model.CoreTypes.MODEL_S310 Then
                                     DevicePicture.Model = "S200"
 
                                     If S200_CurrentSettings.AuxBoardStatus.FactorySetting And &H1 Then
                                         If S200_CurrentSettings.AuxBoardStatus.FactorySetting And &H6 Then
-                                            TestModel = 230
+                                            TestModel = Model.CoreTypes.MODEL_S230
                                             DevicePicture.Model = "S230"
                                         End If
                                         If S200_CurrentSettings.AuxBoardStatus.FactorySetting And &H10 Then
-                                            TestModel = 210
+                                            TestModel = Model.CoreTypes.MODEL_S210
                                             DevicePicture.Model = "S210"
                                         End If
                                     End If

@@ -112,7 +112,8 @@ Partial Public Class LiquidMeasurement
   Private Sub SaveConfigFile()
 
     Select Case TestModel
-      Case 200, 210, 230, 310, 330
+      Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+       Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
         SavingAllSettings = True
         Cursor = Cursors.WaitCursor
         DoStartStop(False, False)
@@ -129,7 +130,8 @@ Partial Public Class LiquidMeasurement
     Dim linenum As Integer = 0
 
     Select Case TestModel
-      Case 200, 210, 230, 310, 330
+      Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+       Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
         ' The password is sent only for the listed models, but the upload continues for any model.
         If PasswordNeeded Then
           SendCmdWait(8, "YOUR_DEVICE_PASSWORD", CmdDelay)
@@ -509,7 +511,8 @@ Partial Public Class LiquidMeasurement
   Private Sub SaveSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) _
                                             Handles SaveSettingsToolStripMenuItem.Click
     Select Case TestModel
-      Case 200, 210, 230, 310, 330
+      Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+       Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
       Case Else
         MsgBox("No TruSense unit detected to save settings from!", MsgBoxStyle.Exclamation, "Save Settings")
         Exit Sub
@@ -549,7 +552,8 @@ Partial Public Class LiquidMeasurement
     Static UploadConfigFileName As String = String.Empty
 
     Select Case TestModel
-      Case 200, 210, 230, 310, 330
+      Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+       Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
       Case Else
         MsgBox("No TruSense unit detected to upload settings to!", MsgBoxStyle.Exclamation, "Restore Settings")
         Exit Sub

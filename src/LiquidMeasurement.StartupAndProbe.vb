@@ -407,22 +407,22 @@ Partial Public Class LiquidMeasurement
     'the $ID command.
     Public Shared Function CheckIdModel(ByVal idprod As String, idmsg As String) As Integer
         'Order is important here
-        If idmsg.Contains("S200") Then Return 200
+        If idmsg.Contains("S200") Then Return Model.CoreTypes.MODEL_S200
         ' A message holding several model names returns the first match in this order, e.g. one
         ' with both "S200" and "S210" gives 200.
-        If idmsg.Contains("S210") Then Return 210
-        If idmsg.Contains("S230") Then Return 230
+        If idmsg.Contains("S210") Then Return Model.CoreTypes.MODEL_S210
+        If idmsg.Contains("S230") Then Return Model.CoreTypes.MODEL_S230
         ' S300 and S310 are told apart only by the product string: a product ending in "-330"
         ' gives 330, anything else gives 310.
         If idmsg.Contains("S300") OrElse idmsg.Contains("S310") Then
             If idprod.EndsWith("-330") Then
-                Return 330
+                Return Model.CoreTypes.MODEL_S330
             Else
-                Return 310
+                Return Model.CoreTypes.MODEL_S310
             End If
         End If
-        If idmsg.Contains("S310") Then Return 310
-        If idmsg.Contains("S330") Then Return 330
+        If idmsg.Contains("S310") Then Return Model.CoreTypes.MODEL_S310
+        If idmsg.Contains("S330") Then Return Model.CoreTypes.MODEL_S330
 
         Return 0 'not found
     End Function 'CheckIdModel
@@ -563,7 +563,8 @@ Partial Public Class LiquidMeasurement
                                             ' can pass the check below.
                                             Commands.SendCmdWait(0, Model.CmdDelay)
                                             Select Case TestModel
-                                                Case 200, 210, 230, 310, 330  ' Want to accept S200, S210 S230 S310 S330 and 310 as passing
+                                                Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+                                                 Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330  ' Want to accept S200, S210 S230 S310 S330 and 310 as passing
                                                     ProbingUnit = False
                                                     FilesSupport.LogInfo("Probing Unit Finished Successfully")
                                                     Return True
@@ -642,7 +643,8 @@ Partial Public Class LiquidMeasurement
                 UpdateStatusBar("Connected!")
 
                 Select Case TestModel
-                    Case 200, 210, 230, 310, 330  'List values that are allowed to upload data!
+                    Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
+                     Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330  'List values that are allowed to upload data!
                         Me.Cursor = Cursors.WaitCursor
                         InitiateDoingSettings(S200_Module.SettingsCmdsS200)
                     Case Else
