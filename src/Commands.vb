@@ -45,45 +45,45 @@ Public Class Commands
                 ' on. For example, BuildNum 113 skips 40, 41 and 42 but sends 48, 49 and 50.
                 ' BuildNum 37 skips 14.
                 Select Case CmdID
-                    Case 8      '   ASCII TIME
-                        ' Command 8 is only sent when a password is needed. Otherwise it is
+                    Case S200_Module.Commands.ENTER_PASSWORD_NO_ECHO_CMD
+                        ' The password command is only sent when a password is needed. Otherwise it is
                         ' treated as done.
                         If Not LiquidMeasurement.PasswordNeeded Then
                             Return True
                         End If
 
-                    Case 40     '   Set Preprogrammed Messages
+                    Case S200_Module.Commands.LOW_P_MEASUREMENT_FILTER_200_Hz_MODE__ECHO_ENGINEERING
                         If Model.CurrentUnit.BuildNum >= 113 Then
                             Return True     '   Not defined for Build 113+
                         End If
 
-                    Case 41     '   Set Continuous measurements
+                    Case S200_Module.Commands.MED_P_MEASUREMENT_FILTER_200_Hz_MODE__ECHO_ENGINEERING
                         If Model.CurrentUnit.BuildNum >= 113 Then
                             Return True     '   Not defined for Build 113+
                         End If
 
-                    Case 42     '   Set Speed Units
+                    Case S200_Module.Commands.SKIP_OUTPUT_200_Hz_MODE__ECHO_ENGINEERING
                         If Model.CurrentUnit.BuildNum >= 113 Then
                             Return True     '   Not defined for Build 113+
                         End If
 
 
-                    Case 48     '   New Alarms configurations
+                    Case S200_Module.Commands.Consecutive_Errors_AllowedLS_Set
                         If Model.CurrentUnit.BuildNum < 113 Then
                             Return True     '   Not defined for Build < 113
                         End If
 
-                    Case 49     '   Set LCD text
+                    Case S200_Module.Commands.Error_ReportingLS_Set
                         If Model.CurrentUnit.BuildNum < 113 Then
                             Return True     '   Not defined for Build < 113
                         End If
 
-                    Case 50     '   Audio level : new for Build 113+
+                    Case S200_Module.Commands.FitlerMode_MeasInterval_NoiseVal_RunAverage_LS_Set
                         If Model.CurrentUnit.BuildNum < 113 Then
                             Return True     '   Not defined for Build < 113
                         End If
 
-                    Case 14
+                    Case S200_Module.Commands.PPM_ILR_CMD
                         If Model.CurrentUnit.BuildNum >= 37 Then
                             Return True     '   Not sent for Build 37+
                         End If

@@ -503,13 +503,13 @@ Partial Public Class LiquidMeasurement
             ima_20 = CSng(Val(S200_CurrentSettings.CurrentLoopSetting.Range_20mA))
             'Normal analog output: (Low distance = low current; High distance = High current)
             If its_4 > ima_20 Then
-                false_ma4 = 4.0F
+                false_ma4 = CURRENT_MIN
                 false_ma20 = CURRENT_MAX
                 range_high = its_4
                 range_low = ima_20
             Else
                 false_ma4 = CURRENT_MAX
-                false_ma20 = 4.0F
+                false_ma20 = CURRENT_MIN
                 range_high = ima_20
                 range_low = its_4
             End If
@@ -556,7 +556,7 @@ Partial Public Class LiquidMeasurement
                 Cur_power = CInt(Val(distance.Strength.Strength))
                 Me.lblPowerIntensity.Text = MapPowerIntensityToQuality(Cur_power)
                 Me.lblPowerIntensityVal.Text = distance.Strength.Strength
-                If PowerList.Count = 5 Then PowerList.RemoveAt(0)
+                If PowerList.Count = POWER_LIST_MAX_SIZE Then PowerList.RemoveAt(0)
                 PowerList.Add(Cur_power)
                 vpgbPeak.Value = Cur_power
                 Dim i As Integer = 0
@@ -581,19 +581,19 @@ Partial Public Class LiquidMeasurement
             '--------------------------------------
             Select Case S200_CurrentSettings.CurrentLoopSetting.ErrorHandling
                 Case "0"
-                    If cur_calc < 4.0F Then
+                    If cur_calc < CURRENT_MIN Then
                         cur_calc = ERROR_CURRENT_MAX
                     ElseIf cur_calc > CURRENT_MAX Then
                         cur_calc = ERROR_CURRENT_MAX
                     End If
                 Case "1"
-                    If cur_calc < 4.0F Then
+                    If cur_calc < CURRENT_MIN Then
                         cur_calc = ERROR_CURRENT_MIN
                     ElseIf cur_calc > CURRENT_MAX Then
                         cur_calc = ERROR_CURRENT_MIN
                     End If
                 Case Else
-                    If cur_calc < 4.0F Then
+                    If cur_calc < CURRENT_MIN Then
                         cur_calc = ERROR_CURRENT_MIN
                     ElseIf cur_calc > CURRENT_MAX Then
                         cur_calc = ERROR_CURRENT_MAX
@@ -616,7 +616,7 @@ Partial Public Class LiquidMeasurement
 
     'S200
     Private Sub SetMeasurementColors(ByVal calc_cur As Single)
-        If calc_cur < 4.0F OrElse calc_cur > CURRENT_MAX Then
+        If calc_cur < CURRENT_MIN OrElse calc_cur > CURRENT_MAX Then
             SetMeasurementColors(True)
         Else
             SetMeasurementColors(False)

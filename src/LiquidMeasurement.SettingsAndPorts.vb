@@ -134,7 +134,7 @@ Partial Public Class LiquidMeasurement
        Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
         ' The password is sent only for the listed models, but the upload continues for any model.
         If PasswordNeeded Then
-          SendCmdWait(8, "YOUR_DEVICE_PASSWORD", CmdDelay)
+          SendCmdWait(S200_Module.Commands.ENTER_PASSWORD_NO_ECHO_CMD, "YOUR_DEVICE_PASSWORD", CmdDelay)
         End If
     End Select
 

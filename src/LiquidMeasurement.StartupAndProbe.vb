@@ -289,7 +289,7 @@ Partial Public Class LiquidMeasurement
         If Model.S200_Password = String.Empty Then Model.S200_Password = "admin"
 
         For idx As Integer = 0 To UBound(S200_Module.SettingsCmdsS200)
-            If S200_Module.SettingsCmdsS200(idx).Cmd = 8 Then
+            If S200_Module.SettingsCmdsS200(idx).Cmd = S200_Module.Commands.ENTER_PASSWORD_NO_ECHO_CMD Then
                 Exit For
             End If
         Next
@@ -391,9 +391,9 @@ Partial Public Class LiquidMeasurement
             For Each Port In comPorts
                 StrippedName = Serial.StripComPortName(Port)
                 ' Add throws if two ports strip to the same name, so stripped names must be
-                ' unique. The value added here is immediately replaced by 115200.
+                ' unique. The value added here is immediately replaced by MAX_BAUD.
                 Model.ComPortItems.Add(StrippedName, Model.BaudRates(Model.BaudRates.Length - 1))
-                Model.ComPortItems(StrippedName) = 115200
+                Model.ComPortItems(StrippedName) = Model.MAX_BAUD
             Next Port
             Return True
         End If
@@ -692,11 +692,11 @@ Partial Public Class LiquidMeasurement
         Select Case pival
             Case EXCELLENT_POWER_MIN To EXCELLENT_POWER_MAX
                 Return "Excellent"
-            Case GOOD_POWER_MIN To 999
+            Case GOOD_POWER_MIN To GOOD_POWER_MAX
                 Return "Good"
             Case FAIR_POWER_MIN To FAIR_POWER_MAX
                 Return "Fair"
-            Case 0 To POOR_POWER_MAX
+            Case POOR_POWER_MIN To POOR_POWER_MAX
                 Return "Poor"
             Case Else
                 Return "Unknown"
