@@ -152,7 +152,7 @@ Partial Public Class LiquidMeasurement
                 'Single Distance Measurement - Small erect target 
                 If msg.Length >= 3 Then
                     'place the distance calculated into the DisMeasures array    
-                    MultiMeasurement.MeasItem(0).TargetLabel = CMD_PROBE
+                    MultiMeasurement.MeasItem(0).TargetLabel = "ST"
                     MultiMeasurement.MeasItem(0).Distance = msg(1)
                     MultiMeasurement.MeasItem(0).Units = S200_CurrentSettings.MeasureUnits
 
@@ -276,7 +276,7 @@ Partial Public Class LiquidMeasurement
                 'Multiple Data for Small Target Data
                 If msg.Length >= 3 Then
                     'Primary Distance Measurement 
-                    MultiMeasurement.MeasItem(0).TargetLabel = CMD_PROBE
+                    MultiMeasurement.MeasItem(0).TargetLabel = "ST"
                     MultiMeasurement.MeasItem(0).Distance = msg(1)
                     MultiMeasurement.MeasItem(0).Units = S200_CurrentSettings.MeasureUnits
 
@@ -324,7 +324,7 @@ Partial Public Class LiquidMeasurement
                             MultiMeasurement.MeasItem(0).TargetLabel = "1st"
                         Case "3"
                             'Small Erect Target
-                            MultiMeasurement.MeasItem(0).TargetLabel = CMD_PROBE
+                            MultiMeasurement.MeasItem(0).TargetLabel = "ST"
                         Case "4"
                             'Laser Measurement
                             MultiMeasurement.MeasItem(0).TargetLabel = "L"
@@ -376,7 +376,7 @@ Partial Public Class LiquidMeasurement
                         If msg.Length >= 7 Then
                             'First measurement
                             'Primary Distance Measurement 
-                            MultiMeasurement.MeasItem(0).TargetLabel = CMD_PROBE
+                            MultiMeasurement.MeasItem(0).TargetLabel = "ST"
                             MultiMeasurement.MeasItem(0).Distance = msg(2)
                             MultiMeasurement.MeasItem(0).Units = msg(3)
 
@@ -462,7 +462,7 @@ Partial Public Class LiquidMeasurement
                             If msg(3) <> "-" Then
                                 ' In this block the second and third distances are labelled as the
                                 ' small-target and laser readings, not "2nd" and "3rd".
-                                MultiMeasurement.MeasItem(1).TargetLabel = CMD_PROBE
+                                MultiMeasurement.MeasItem(1).TargetLabel = "ST"
                                 MultiMeasurement.MeasItem(1).Units = msg(5)
                             End If
 
@@ -502,7 +502,7 @@ Partial Public Class LiquidMeasurement
                             'Fourth measurement
                             MultiMeasurement.MeasItem(3).Distance = msg(5)
                             If msg(5) <> "-" Then
-                                MultiMeasurement.MeasItem(3).TargetLabel = CMD_PROBE
+                                MultiMeasurement.MeasItem(3).TargetLabel = "ST"
                                 MultiMeasurement.MeasItem(3).Units = msg(7)
                             End If
 

@@ -4,8 +4,8 @@ Public Class LiquidSenseSetting
     Implements ILiquidSenseSettings
 
     ''' <summary>
-    ''' These match the ConsecutiveErrors strings written in ConvertSettings. Change both together,
-    ''' or saved values will read back to a different button.
+    ''' ConvertSettings writes these as the ConsecutiveErrors strings, and each reads back to its own
+    ''' button.
     ''' </summary>
     Private Const NO_TURBULANCE As Integer = 3
     Private Const SLIGHT_TURBULANCE As Integer = 10
@@ -718,15 +718,15 @@ Public Class LiquidSenseSetting
             Model.S200_CurrentSettings.LiquidMeasurementsSetting.ErrorReporting = "0"
         End If
         If rdoNoTurbulance.Checked Then
-            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = "3"
+            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = NO_TURBULANCE.ToString
         ElseIf rdoSlightTurbulance.Checked Then
-            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = "10"
+            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = SLIGHT_TURBULANCE.ToString
         ElseIf rdoModerateTurbulance.Checked Then
-            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = "100"
+            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = MODERATE_TURBULANCE.ToString
         ElseIf rdoVeryTurbulent.Checked Then
-            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = "255"
+            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = VERY_TURBULENT.ToString
         Else
-            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = "10"
+            Model.S200_CurrentSettings.LiquidMeasurementsSetting.ConsecutiveErrors = SLIGHT_TURBULANCE.ToString
         End If
 
         If rdoFeet.Checked Then
