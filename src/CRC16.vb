@@ -6,7 +6,7 @@ Public Class CRC16
     ''' </summary>
     Public Shared Function DoCrc16(ByVal msg As String, Optional ByVal size As Integer = -1) As String
         ' Static, so this 256-entry lookup table is built once and shared by every call.
-        Static numArray As UShort() = New UShort() {
+        Static CrcTable As UShort() = New UShort() {
             0, 49345, 49537, 320, 49921, 960, 640, 49729, 50689, 1728, 1920, 51009, 1280, 50625, 50305, 1088,
             52225, 3264, 3456, 52545, 3840, 53185, 52865, 3648, 2560, 51905, 52097, 2880, 51457, 2496, 2176, 51265,
             55297, 6336, 6528, 55617, 6912, 56257, 55937, 6720, 7680, 57025, 57217, 8000, 56577, 7616, 7296, 56385,
@@ -24,23 +24,23 @@ Public Class CRC16
             34817, 18624, 18816, 35137, 19200, 35777, 35457, 19008, 19968, 36545, 36737, 20288, 36097, 19904, 19584, 35905,
             17408, 33985, 34177, 17728, 34561, 18368, 18048, 34369, 33281, 17088, 17280, 33601, 16640, 33217, 32897, 16448}
         ' Starts from zero, so an empty range (size 0) returns "0000".
-        Dim num3 As UShort = 0
+        Dim crc As UShort = 0
         Dim index As Integer
         If (size < 0) Then
             size = msg.Length
         End If
-        Dim num2 As Integer = (size - 1)
+        Dim lastIndex As Integer = (size - 1)
         index = 0
-        Do While (index <= num2)
+        Do While (index <= lastIndex)
             ' Each character must have a code from 0 to 255, or ToByte throws. A size beyond
             ' msg.Length throws when Chars is read.
-            Dim num4 As Integer = (CInt((num3 Xor System.Convert.ToByte(msg.Chars(index)))) And &HFF)
+            Dim tableIndex As Integer = (CInt((crc Xor System.Convert.ToByte(msg.Chars(index)))) And &HFF)
             ' The low byte picks the table entry and the rest shifts down by eight bits. Example:
             ' a single character with code 1 picks entry 1 (49345) and yields "C0C1".
-            num3 = CUShort(num3 >> 8 Xor numArray(num4))
+            crc = CUShort(crc >> 8 Xor CrcTable(tableIndex))
             index += 1
         Loop
-        Return num3.ToString("X4")
+        Return crc.ToString("X4")
     End Function ' of CRC16 function
 
 End Class

@@ -26,12 +26,12 @@ Partial Public Class LiquidMeasurement
 
     Private Sub ChangeDistanceOffsetToolStripMenuItem_Click(sender As Object, e As EventArgs) _
     Handles ChangeDistanceOffsetToolStripMenuItem.Click
-        Dim it As String = S200_CurrentSettings.MeasureUnits
-        If it = "F" Then
-            it = CStr("FT")
+        Dim units As String = S200_CurrentSettings.MeasureUnits
+        If units = "F" Then
+            units = CStr("FT")
         End If
         With DistanceOffset
-            .lblDistanceOffsetUnits.Text = it
+            .lblDistanceOffsetUnits.Text = units
             .nudDistanceOffset.Value = CDec(CDbl(Val(S200_CurrentSettings.UserOffset)))
             .HasChanges = False
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -108,9 +108,8 @@ Partial Public Class LiquidMeasurement
                 'True-S300 Series:
                 Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
                  Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
-                    Dim rev As ILiquidSenseSettings = theLiquidSenseSettings
                     Me.Cursor = Cursors.WaitCursor
-                    rev.ClearItems()
+                    theLiquidSenseSettings.ClearItems()
                     DoStartStop(False, False)
                     Try
                         If SendCmdWait(CMD.MM, CMD_WAIT_DELAY, True) = False Then Throw New Exception("MM")
@@ -131,17 +130,17 @@ Partial Public Class LiquidMeasurement
                         Exit Sub
                     End Try
                     DoStartStop(True, False)
-                    rev.HasChanges = False
+                    theLiquidSenseSettings.HasChanges = False
                     Me.Cursor = Cursors.Default
-                    If rev.ShowDialog() = DialogResult.OK Then
-                        If rev.HasChanges Then
+                    If theLiquidSenseSettings.ShowDialog() = DialogResult.OK Then
+                        If theLiquidSenseSettings.HasChanges Then
                             Me.Cursor = Cursors.WaitCursor
                             ClearScreenMeasurementData()
                             DoStartStop(False, False)
-                            S200ChangedItems.CurrentLoopSettingChanged = rev.CurrentLoopSettingChanged
-                            S200ChangedItems.LiquidSenseSettingsChanged = rev.LiquidSenseSettingsChanged
-                            S200ChangedItems.MeasurementUnitsChanged = rev.MeasurementUnitsChanged
-                            S200ChangedItems.TargetModeChanged = rev.TargetModeChanged
+                            S200ChangedItems.CurrentLoopSettingChanged = theLiquidSenseSettings.CurrentLoopSettingChanged
+                            S200ChangedItems.LiquidSenseSettingsChanged = theLiquidSenseSettings.LiquidSenseSettingsChanged
+                            S200ChangedItems.MeasurementUnitsChanged = theLiquidSenseSettings.MeasurementUnitsChanged
+                            S200ChangedItems.TargetModeChanged = theLiquidSenseSettings.TargetModeChanged
 
                             DoLaserPointerOff()
                             CheckFixedSettingsItems()
@@ -401,14 +400,14 @@ Partial Public Class LiquidMeasurement
     End Sub
 
     Private Sub SetCurrentLoopInfo(ByRef setting As CurrentLoop)
-        Dim its As Single, imas As Single
-        its = CSng(Val(setting.Range_4mA))
-        imas = CSng(Val(setting.Range_20mA))
+        Dim range4mA As Single, range20mA As Single
+        range4mA = CSng(Val(setting.Range_4mA))
+        range20mA = CSng(Val(setting.Range_20mA))
         Dim un As String = S200_CurrentSettings.MeasureUnits
         If un = "F" Then un = CStr("FT")
         un = " " & un
-        lbl4mADistance.Text = String.Format("{0:0.0#}{1}", its, un)
-        lbl20mADistance.Text = String.Format("{0:0.0#}{1}", imas, un)
+        lbl4mADistance.Text = String.Format("{0:0.0#}{1}", range4mA, un)
+        lbl20mADistance.Text = String.Format("{0:0.0#}{1}", range20mA, un)
     End Sub
 
     Private Property LaserPointerEnable As Boolean
@@ -495,23 +494,23 @@ Partial Public Class LiquidMeasurement
         Try
             'Get current loop range settings:
             '--------------------------------
-            Dim its_4 As Single, ima_20 As Single
+            Dim range_4mA As Single, range_20mA As Single
             Dim false_ma4 As Single, false_ma20 As Single
             Dim range_high As Single, range_low As Single
             Dim cur_calc As Single
-            its_4 = CSng(Val(S200_CurrentSettings.CurrentLoopSetting.Range_4mA))
-            ima_20 = CSng(Val(S200_CurrentSettings.CurrentLoopSetting.Range_20mA))
+            range_4mA = CSng(Val(S200_CurrentSettings.CurrentLoopSetting.Range_4mA))
+            range_20mA = CSng(Val(S200_CurrentSettings.CurrentLoopSetting.Range_20mA))
             'Normal analog output: (Low distance = low current; High distance = High current)
-            If its_4 > ima_20 Then
+            If range_4mA > range_20mA Then
                 false_ma4 = CURRENT_MIN
                 false_ma20 = CURRENT_MAX
-                range_high = its_4
-                range_low = ima_20
+                range_high = range_4mA
+                range_low = range_20mA
             Else
                 false_ma4 = CURRENT_MAX
                 false_ma20 = CURRENT_MIN
-                range_high = ima_20
-                range_low = its_4
+                range_high = range_20mA
+                range_low = range_4mA
             End If
             Dim Cur_Range As Single = range_high - range_low
 
@@ -658,8 +657,8 @@ Partial Public Class LiquidMeasurement
     End Sub
 
     Private Function Map(ByVal power As Integer) As Integer
-        Dim d1 As Integer
-        Dim p1 As Integer
+        Dim PowerSpan As Integer
+        Dim RangeSpan As Integer
         Dim PowerMin As Integer
         Dim PowerMax As Integer
         Dim RangeMin As Integer
@@ -668,9 +667,9 @@ Partial Public Class LiquidMeasurement
         PowerMax = vpgbPeak.Maximum
         RangeMin = vpgbPeak.Left
         RangeMax = vpgbPeak.Right
-        d1 = PowerMax - PowerMin
-        p1 = RangeMax - RangeMin
-        Return CInt(((power - PowerMin) * p1) / d1 + RangeMin)
+        PowerSpan = PowerMax - PowerMin
+        RangeSpan = RangeMax - RangeMin
+        Return CInt(((power - PowerMin) * RangeSpan) / PowerSpan + RangeMin)
     End Function
 
     Private Function CheckTheCRC(ByRef Input_data As String, ByRef msg() As String) As Boolean

@@ -10,7 +10,7 @@ Partial Public Class LiquidMeasurement
     Private Function CheckIDField(IDmsg() As String) As Boolean
         Dim UnitFW() As String = Nothing
 
-        Dim DL As DeviceLabels
+        Dim SavedLabels As DeviceLabels
 
         CheckIDField = False
         If IDmsg.Length = 5 Then
@@ -21,9 +21,9 @@ Partial Public Class LiquidMeasurement
             TestModel = CheckIdModel("", UnitFW(0))
             If TestModel = Model.CoreTypes.MODEL_S200 Then
                 '------------------------------------------------------------------------------
-                DL = DevicePicture
+                SavedLabels = DevicePicture
                 ClearItemVals()
-                DevicePicture = DL
+                DevicePicture = SavedLabels
 
                 With DevicePicture
                     .Model = "S200"
@@ -81,9 +81,9 @@ Partial Public Class LiquidMeasurement
             If TestModel = Model.CoreTypes.MODEL_S200 OrElse TestModel = Model.CoreTypes.MODEL_S210 OrElse
                 TestModel = Model.CoreTypes.MODEL_S230 OrElse TestModel = Model.CoreTypes.MODEL_S310 OrElse
                 TestModel = Model.CoreTypes.MODEL_S330 Then
-                DL = DevicePicture
+                SavedLabels = DevicePicture
                 ClearItemVals()
-                DevicePicture = DL
+                DevicePicture = SavedLabels
                 With DevicePicture
                     Select Case TestModel
                         Case Model.CoreTypes.MODEL_S200 : .Model = "S200"
@@ -141,10 +141,10 @@ Partial Public Class LiquidMeasurement
 #Region " Received GTP data processing"
 
     Private Sub ProcessReply(Input_data As String)
-        Dim LM As String
+        Dim MsgText As String
         Dim Item() As String = Nothing
-        Dim h As Boolean = False
-        Dim u As Integer
+        Dim handled As Boolean = False
+        Dim i As Integer
 
         Dim RcvdMsg As String
         Dim ErrID As String
@@ -164,10 +164,10 @@ Partial Public Class LiquidMeasurement
                     Input_data = Input_data.TrimStart("$".ToCharArray)  ' Remove the starting $
                     Item = Input_data.Split(",*".ToCharArray, StringSplitOptions.RemoveEmptyEntries)    ' The rest can only be: OK/ID/ER/PE/ME/AD/AZ followed by a (*CRC).
                     If (Item Is Nothing) OrElse (Item.Length = 0) Then
-                        h = True
+                        handled = True
                     Else
-                        For u = 0 To UBound(Item)
-                            Item(u) = Item(u).Trim
+                        For i = 0 To UBound(Item)
+                            Item(i) = Item(i).Trim
                         Next
 
                         ' A reply that fails its check is dropped here without a log entry or
@@ -184,44 +184,44 @@ Partial Public Class LiquidMeasurement
                                 If ProbingUnit Then
                                     ProbeUnit(PROBE_RESP)
                                 End If
-                                h = True
+                                handled = True
                             Case "ID"
                                 CurrentUnit.ID_String = Input_data
-                                h = CheckIDField(Item)
-                            ' h stays False for an error reply, so it is logged as an invalid msg
+                                handled = CheckIDField(Item)
+                            ' handled stays False for an error reply, so it is logged as an invalid msg
                             ' unless probing.
                             Case "ER"
                                 ErrID = Item(1)
                             Case Else
-                                h = HandleExpectedKnownResponses(Input_data)
+                                handled = HandleExpectedKnownResponses(Input_data)
                         End Select
-                        If Not h Then
-                            LM = LastMsg
+                        If Not handled Then
+                            MsgText = LastMsg
                         End If
                     End If
 
                 ElseIf Input_data.Trim() = String.Empty Then
-                    h = True
+                    handled = True
                 Else
-                    h = HandleExpectedKnownResponses(Input_data)
+                    handled = HandleExpectedKnownResponses(Input_data)
                 End If
 
-                If h Then
+                If handled Then
                     Exit Sub
                 End If
 
                 ' During probing, unmatched replies are dropped quietly.
                 If Not ProbingUnit Then                             ' If NOT doing Unit probing
-                    LM = String.Format("Invalid msg: '{0}'", Input_data)
-                    FilesSupport.LogInfo(LM)
-                    Debug.Print(LM)
+                    MsgText = String.Format("Invalid msg: '{0}'", Input_data)
+                    FilesSupport.LogInfo(MsgText)
+                    Debug.Print(MsgText)
                     DoErrorBeep()
                 End If
 
             Catch ex As Exception
-                LM = String.Format("ProcessReply(): '{0}'", ex.Message)
-                FilesSupport.LogInfo(LM)
-                MsgBox(LM, MsgBoxStyle.OkOnly, "ProcessReply()")
+                MsgText = String.Format("ProcessReply(): '{0}'", ex.Message)
+                FilesSupport.LogInfo(MsgText)
+                MsgBox(MsgText, MsgBoxStyle.OkOnly, "ProcessReply()")
             End Try
         End If
     End Sub

@@ -38,16 +38,16 @@ Partial Public Class LiquidMeasurement
     End Sub 'WndProc
 
     Private Sub OnDeviceChange(ByVal wParam As IntPtr, ByVal lParam As IntPtr)
-        Dim et As Integer = wParam.ToInt32
-        Select Case et
+        Dim eventType As Integer = wParam.ToInt32
+        Select Case eventType
             ' Only arrival and remove-complete events trigger a port rescan; all other device
             ' events are ignored.
             Case &H8000 'DBT_DEVICEARRIVAL
                 Debug.Print("DBT_DEVICEARRIVAL")
-                ProcessConnectChange(et, lParam)
+                ProcessConnectChange(eventType, lParam)
             Case &H8004 'DBT_DEVICEREMOVECOMPLETE
                 Debug.Print("DBT_DEVICEREMOVECOMPLETE")
-                ProcessConnectChange(et, lParam)
+                ProcessConnectChange(eventType, lParam)
         End Select
     End Sub 'OnDeviceChange
 
@@ -57,15 +57,15 @@ Partial Public Class LiquidMeasurement
         Dim UpdateMenu As Boolean = False
         Dim prevComPort As String = String.Empty
         'Use dbcch_devicetype to interpret the rest of the structure
-        Dim VolHdr As New WndProc.DEV_BROADCAST_HDR
+        Dim BroadcastHdr As New WndProc.DEV_BROADCAST_HDR
         Dim devInf As New WndProc.DEV_BROADCAST_DEVICEINTERFACE_1
         Dim portInfo As New WndProc.DEV_BROADCAST_PORT
         Dim changes As String = String.Empty
 
         ' The header is read first because its dbch_devicetype decides which structure layout the
         ' rest of lParam has; only types 5 and 3 are decoded further.
-        Marshal.PtrToStructure(lParam, VolHdr)
-        If VolHdr.dbch_devicetype = 5 Then 'DBT_DEVTYP_DEVICEINTERFACE
+        Marshal.PtrToStructure(lParam, BroadcastHdr)
+        If BroadcastHdr.dbch_devicetype = 5 Then 'DBT_DEVTYP_DEVICEINTERFACE
             'Dev Numbers 
             Marshal.PtrToStructure(lParam, devInf)
             Dim strname As String
@@ -83,14 +83,14 @@ Partial Public Class LiquidMeasurement
                 Debug.Print(changes)
                 FilesSupport.LogInfo(changes)
             End If
-        ElseIf VolHdr.dbch_devicetype = 3 Then 'DBT_DEVTYP_PORT
-            Dim kk As Integer = Marshal.ReadInt32(lParam)
+        ElseIf BroadcastHdr.dbch_devicetype = 3 Then 'DBT_DEVTYP_PORT
+            Dim structSize As Integer = Marshal.ReadInt32(lParam)
             Dim strdevicename As New StringBuilder
             ' Offset 12 skips the three 32-bit header fields (size, device type, reserved). The
             ' first Int32 at lParam is the total structure size, so bytes 12 to size-1 hold the
             ' port name.
-            Dim devName As Integer = 12
-            For i As Integer = devName To kk - 1
+            Dim nameOffset As Integer = 12
+            For i As Integer = nameOffset To structSize - 1
                 strdevicename.Append(ChrW(Marshal.ReadByte(lParam, i)))
             Next
             Debug.Print(strdevicename.ToString())
@@ -190,23 +190,23 @@ Partial Public Class LiquidMeasurement
 
     Private Sub RegisterDevices()
         'RegisterDeviceNotification
-        Dim hQUDP_Notify As IntPtr
+        Dim hNotify As IntPtr
         ' hNotifyDevNodes must have at least as many slots as GuidInterfaceList; slot i holds the
         ' handle for GUID i.
         For i As Integer = 0 To GuidInterfaceList.Length - 1
-            hQUDP_Notify = RegisterNotification(GuidInterfaceList(i))
-            hNotifyDevNodes(i) = hQUDP_Notify
-            Debug.Print(hQUDP_Notify.ToString)
+            hNotify = RegisterNotification(GuidInterfaceList(i))
+            hNotifyDevNodes(i) = hNotify
+            Debug.Print(hNotify.ToString)
         Next i
     End Sub 'RegisterDevices
 
     Private Sub UnRegisterDevices()
         'UnRegister
-        Dim hQUDP_Notify As IntPtr
+        Dim hNotify As IntPtr
         For i As Integer = 0 To hNotifyDevNodes.Length - 1
-            hQUDP_Notify = hNotifyDevNodes(i)
+            hNotify = hNotifyDevNodes(i)
             ' Zero handles come from failed registrations and are skipped.
-            If hQUDP_Notify <> IntPtr.Zero Then Liquid_Measurement_Sensor.WndProc.UnregisterDeviceNotification(hQUDP_Notify)
+            If hNotify <> IntPtr.Zero Then Liquid_Measurement_Sensor.WndProc.UnregisterDeviceNotification(hNotify)
         Next
     End Sub 'UnRegisterDevices
 
@@ -448,7 +448,7 @@ Partial Public Class LiquidMeasurement
     ''' </summary>
     Private Function ProbeUnit(ByVal Process As Integer) As Boolean
         'Look for the TalmeRo unit on all possible COM ports and baud rates
-        Dim x2 As Integer
+        Dim speedIdx As Integer
         Dim msg As String
         Dim PortNames As String() = New String(-1) {} ' Initialize ComPorts array to contain zero strings
 
@@ -521,11 +521,11 @@ Partial Public Class LiquidMeasurement
                     Dim ArraySpeeds(Model.BaudRates.Length - 1) As Integer                'Need to move the selected baudrate option to the front and try that first (speed up search)
                     ArraySpeeds(0) = TempSelectBR
 
-                    x2 = UBound(Model.BaudRates)
+                    speedIdx = UBound(Model.BaudRates)
                     For Each speed As Integer In Model.BaudRates
                         If speed <> TempSelectBR Then
-                            ArraySpeeds(x2) = speed
-                            x2 -= 1
+                            ArraySpeeds(speedIdx) = speed
+                            speedIdx -= 1
                         End If
                     Next speed
 

@@ -654,19 +654,19 @@ Public Class LiquidSenseSetting
     ''' </summary>
     Public Sub UpdateLiquidSenseSettings(ByRef settings As Model.CurrentLoop) Implements ILiquidSenseSettings.UpdateLiquidSenseSettings
 
-        Dim MsrSetting As Single
-        Dim OffsetSetting As Single
+        Dim Range4mA As Single
+        Dim Range20mA As Single
 
-        MsrSetting = Val(settings.Range_4mA)
-        OffsetSetting = Val(settings.Range_20mA)
-        If MsrSetting > OffsetSetting Then
+        Range4mA = Val(settings.Range_4mA)
+        Range20mA = Val(settings.Range_20mA)
+        If Range4mA > Range20mA Then
             rdoEmpty4mA.Checked = True
-            nudMeasSpan.Value = (MsrSetting - OffsetSetting)
-            nudInstOffset.Value = OffsetSetting
+            nudMeasSpan.Value = (Range4mA - Range20mA)
+            nudInstOffset.Value = Range20mA
         Else
             rdoEmpty20mA.Checked = True
-            nudMeasSpan.Value = (OffsetSetting - MsrSetting)
-            nudInstOffset.Value = MsrSetting
+            nudMeasSpan.Value = (Range20mA - Range4mA)
+            nudInstOffset.Value = Range4mA
         End If
 
         Select Case settings.ErrorHandling

@@ -32,13 +32,13 @@ Public Class Serial
     ''' </summary>
     Public Shared Function StripComPortName(ByVal portname As String) As String
         'Take a full name with description and return just the COM port with the description removed.
-        Dim ignore As String = portname
-        Dim i As Integer = ignore.IndexOf(" "c)
+        Dim name As String = portname
+        Dim i As Integer = name.IndexOf(" "c)
         If i > 0 Then
             'Remove any salient cruft
-            ignore = ignore.Remove(i)
+            name = name.Remove(i)
         End If
-        Return ignore
+        Return name
     End Function
 
     ''' <summary>
@@ -493,20 +493,20 @@ Public Class Serial
             'Get the contents of the intersection of the two lists
             '   This is the combination of the two lists with duplicates removed.
             For Each Item As String In comPortsDOS
-                Dim iCountin As Integer
-                Dim iCountout As Integer
+                Dim iFirst As Integer
+                Dim iLast As Integer
 
                 ' FindIndex takes a one-argument predicate, so the search value is passed through
                 ' this field to ContainsComPort and must be set before each search.
                 SearchVal = Item
-                iCountin = comPortsRegistry.FindIndex(AddressOf ContainsComPort)
-                iCountout = comPortsRegistry.FindLastIndex(AddressOf ContainsComPort)
+                iFirst = comPortsRegistry.FindIndex(AddressOf ContainsComPort)
+                iLast = comPortsRegistry.FindLastIndex(AddressOf ContainsComPort)
 
                 ' The first and last index are equal only when exactly one registry entry has this
                 ' port number.
-                If iCountin >= 0 AndAlso iCountin = iCountout Then
+                If iFirst >= 0 AndAlso iFirst = iLast Then
                     'Only a single occurance in Registry. Add Registry name to list
-                    comPorts.Add(comPortsRegistry(iCountin))
+                    comPorts.Add(comPortsRegistry(iFirst))
                 Else
                     'No match or multiple occurances: Add the MS-DOS name to the unknown list.
                     comPortsUnknown.Add(Item)
