@@ -28,11 +28,11 @@ Partial Public Class LiquidMeasurement
     Handles ChangeDistanceOffsetToolStripMenuItem.Click
         Dim units As String = S200_CurrentSettings.MeasureUnits
         If units = "F" Then
-            units = CStr("FT")
+            units = "FT"
         End If
         With DistanceOffset
             .lblDistanceOffsetUnits.Text = units
-            .nudDistanceOffset.Value = CDec(CDbl(Val(S200_CurrentSettings.UserOffset)))
+            .nudDistanceOffset.Value = CDec(Val(S200_CurrentSettings.UserOffset))
             .HasChanges = False
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 If .HasChanges Then
@@ -404,7 +404,7 @@ Partial Public Class LiquidMeasurement
         range4mA = CSng(Val(setting.Range_4mA))
         range20mA = CSng(Val(setting.Range_20mA))
         Dim un As String = S200_CurrentSettings.MeasureUnits
-        If un = "F" Then un = CStr("FT")
+        If un = "F" Then un = "FT"
         un = " " & un
         lbl4mADistance.Text = String.Format("{0:0.0#}{1}", range4mA, un)
         lbl20mADistance.Text = String.Format("{0:0.0#}{1}", range20mA, un)
@@ -533,7 +533,7 @@ Partial Public Class LiquidMeasurement
                 Liquid_Level = range_high - Last_surface
                 Dim un As String
                 un = distance.MeasItem(0).Units
-                If un = "F" Then un = CStr("FT")
+                If un = "F" Then un = "FT"
                 un = " " & un
                 If S200_CurrentSettings.MeasureUnitsDecimals = 2 Then
                     Me.lblDiffSurface.Text = String.Format("{0:0.0#}{1}", Last_surface, un)

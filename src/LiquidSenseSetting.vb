@@ -620,9 +620,9 @@ Public Class LiquidSenseSetting
                 rdoFeet.Checked = True
         End Select
 
-        If CDec(decimals) < nudDecimals.Minimum Then
+        If decimals < nudDecimals.Minimum Then
             nudDecimals.Value = nudDecimals.Minimum
-        ElseIf CDec(decimals) > nudDecimals.Maximum Then
+        ElseIf decimals > nudDecimals.Maximum Then
             ' Don't allow value for decimals to exceed the maximum.
             nudDecimals.Value = nudDecimals.Maximum
         Else

@@ -431,8 +431,8 @@ Public Class Serial
                     End If
                 End If
                 'If the following two character sequence is CHR$(0), CHR$(0), end processing of names
-                If CStr(sDevices(iPos)) = Char.ConvertFromUtf32(0) AndAlso _
-                    CStr(sDevices(iPos + 1)) = Char.ConvertFromUtf32(0) Then
+                If sDevices(iPos) = Char.ConvertFromUtf32(0) AndAlso _
+                    sDevices(iPos + 1) = Char.ConvertFromUtf32(0) Then
                     ' Done scanning - Exit the For loop
                     Exit For
                 End If
@@ -1000,7 +1000,7 @@ Public Class Serial
             Dim portY As Integer = 0
 
             If x.Length > 3 Then x = x.Remove(0, 3)
-            If y.ToString.Length > 3 Then y = y.Remove(0, 3)
+            If y.Length > 3 Then y = y.Remove(0, 3)
 
             portX = CInt(Val(x))
             portY = CInt(Val(y))
