@@ -82,7 +82,6 @@ Public Class FilesSupport
     Public Shared Function BuildProductString(ByVal product As String) As String
 
         Dim str As New System.Text.StringBuilder("", 3 * 80)
-        Dim PassFail(-1) As String
 
 
         ' VB treats Nothing as equal to String.Empty here, so a missing product also returns an
