@@ -71,7 +71,7 @@ Partial Public Class LiquidMeasurement
                 End With
                 SetDeviceIdInfo(CurrentUnit)
 
-                TestModel = 0                           ' Invalid device
+                TestModel = TALMERO_UNKNOWN             ' Invalid device
                 CurrentUnit = Nothing
             End If
         ElseIf IDmsg.Length = 6 Then
@@ -129,7 +129,7 @@ Partial Public Class LiquidMeasurement
                 End With
                 SetDeviceIdInfo(CurrentUnit)
 
-                TestModel = 0                           ' Invalid device
+                TestModel = TALMERO_UNKNOWN             ' Invalid device
                 CurrentUnit = Nothing
             End If
         End If
@@ -152,7 +152,7 @@ Partial Public Class LiquidMeasurement
             Exit Sub
         End If
         ' Once an ID reply sets one of these models, every later reply goes to ProcessReplyS200.
-        ' This routine only parses replies while TestModel holds some other value, such as 0.
+        ' This routine only parses replies while TestModel holds some other value, such as TALMERO_UNKNOWN.
         If (TestModel = Model.CoreTypes.MODEL_S200) OrElse (TestModel = Model.CoreTypes.MODEL_S210) OrElse
             (TestModel = Model.CoreTypes.MODEL_S230) OrElse (TestModel = Model.CoreTypes.MODEL_S310) OrElse
             (TestModel = Model.CoreTypes.MODEL_S330) Then

@@ -374,7 +374,7 @@ Partial Public Class LiquidMeasurement
       If ComPort <> Port Then
         ' Switching to another port resets TestModel. Save and upload then refuse until the model
         ' is detected again.
-        TestModel = 0
+        TestModel = TALMERO_UNKNOWN
       End If
       ' Device info is cleared first, so it stays blank if opening the port fails.
       SetDeviceImageSerialInfo(String.Empty, -1)

@@ -12,7 +12,7 @@ Partial Public Class LiquidMeasurement
 #Region " Declarations "
 
     Friend Shared UploadingSettings As Boolean = False  'Start with assuming we are downloading settings.
-    Public Shared TestModel As Integer = 0
+    Public Shared TestModel As Integer = TALMERO_UNKNOWN
     Friend Shared ResponseID As Integer = 9999
     Public Shared PasswordNeeded As Boolean = True
     Friend Shared CurrentCmdTable As CmdItem() = Nothing   'This will hold whether we are using the original set or S plus set as needed by the unit.
@@ -424,7 +424,7 @@ Partial Public Class LiquidMeasurement
         If idmsg.Contains("S310") Then Return Model.CoreTypes.MODEL_S310
         If idmsg.Contains("S330") Then Return Model.CoreTypes.MODEL_S330
 
-        Return 0 'not found
+        Return TALMERO_UNKNOWN 'not found
     End Function 'CheckIdModel
 
 #End Region ' ID Model Detector
@@ -459,7 +459,7 @@ Partial Public Class LiquidMeasurement
                 ' search at once.
                 ProbeResult = PROBE_START  'Init these here.
                 Try
-                    TestModel = 0
+                    TestModel = TALMERO_UNKNOWN
                     Model.DevicePicture.Model = String.Empty '  no model was detected.
                     SetDevicePictureInfo(Model.DevicePicture)
 
@@ -558,9 +558,9 @@ Partial Public Class LiquidMeasurement
 
                                     Select Case ProbeResult
                                         Case PROBE_RESP
-                                            ' TestModel was reset to 0 when the search started, so
-                                            ' only a model value set while command 0 is handled
-                                            ' can pass the check below.
+                                            ' TestModel was reset to TALMERO_UNKNOWN when the search
+                                            ' started, so only a model value set while command 0 is
+                                            ' handled can pass the check below.
                                             Commands.SendCmdWait(0, Model.CmdDelay)
                                             Select Case TestModel
                                                 Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
