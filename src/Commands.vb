@@ -46,8 +46,8 @@ Public Class Commands
                 ' BuildNum 37 skips 14.
                 Select Case CmdID
                     Case S200_Module.Commands.ENTER_PASSWORD_NO_ECHO_CMD
-                        ' The password command is only sent when a password is needed. Otherwise it is
-                        ' treated as done.
+                        ' The password command is only sent when a password is needed. Otherwise it
+                        ' is treated as done.
                         If Not LiquidMeasurement.PasswordNeeded Then
                             Return True
                         End If
