@@ -229,10 +229,11 @@ Partial Public Class LiquidMeasurement
                 Select Case TestModel
                     Case Model.CoreTypes.MODEL_S200, Model.CoreTypes.MODEL_S210, Model.CoreTypes.MODEL_S230,
                      Model.CoreTypes.MODEL_S310, Model.CoreTypes.MODEL_S330
-                        ' COMM_BAUD_RATE_CMD_ECHO with a non-empty parameter is a baud rate change. Each
-                        ' wait loop ends only when Timer3 is disabled. Command 25 is sent
-                        ' between the two waits, and only then is the local port reopened at
-                        ' the new speed. Integer.Parse throws if the parameter is not numeric.
+                        ' COMM_BAUD_RATE_CMD_ECHO with a non-empty parameter is a baud rate
+                        ' change. Each wait loop ends only when Timer3 is disabled. Command 25
+                        ' is sent between the two waits, and only then is the local port
+                        ' reopened at the new speed. Integer.Parse throws if the parameter is
+                        ' not numeric.
                         If CmdTbl(ndx).Cmd = S200_Module.Commands.COMM_BAUD_RATE_CMD_ECHO AndAlso CmdTbl(ndx).Param.Trim <> String.Empty Then
                             Timer3.Start()
                             Do While Timer3.Enabled
