@@ -218,6 +218,14 @@ Partial Public Class LiquidMeasurement
         CloseDownProgram()
     End Sub 'LiquidMeasurement_FormClosing
 
+    Private Sub LiquidMeasurement_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ' For Mono's quit message, which goes to the main form's window while there is a main form
+        ' and is lost when that window is already gone; with none it goes to a window that stays.
+        ' Disposed follows every close, Application.Exit's too (it raises no FormClosed).
+        My.Application.ApplicationContext.MainForm = Nothing
+        Application.ExitThread()
+    End Sub 'LiquidMeasurement_Disposed
+
     Public Sub CloseDownProgram()
         ' Registrations are removed first so no device message arrives while the port and settings
         ' are being shut down.
